@@ -146,6 +146,8 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
         /// <summary>
         /// 결과(응답) 메시지
         /// </summary>
+        /// <remarks>ResultMessage parses into this, so XML carries the message alone.</remarks>
+        [XmlIgnore]
         public MelreRix.Windows.License.Client.Shared.ParameterCollection Parameters {
             get {
                 return _parameters;
