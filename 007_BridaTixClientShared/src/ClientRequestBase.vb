@@ -5,7 +5,7 @@ Public MustInherit Class ClientRequestBase
 
         ' Each request records the UI culture of the thread that built it, as a neutral name such
         ' as "ko" for "ko-KR".
-        ClientLocale = LocalizationHelper.GetUICultureBaseName(System.Threading.Thread.CurrentThread.CurrentUICulture)
+        ClientLocale = ResultMessageHelper.GetUICultureBaseName(System.Threading.Thread.CurrentThread.CurrentUICulture)
 
     End Sub
 

@@ -34,7 +34,7 @@ Public Class ResultMessageHelper
     Public Shared Function CreateLocalizedGenericQueryResult(Of T)(result As Boolean, message As String, resultCode As Integer, cultureName As String) As GenericQueryResult(Of T)
         Dim ret = New GenericQueryResult(Of T)(result, message, resultCode)
         ret.Result = result
-        ret.Message = GetLocalizedResultText(ret.ResultCode, ret.Message, True, False, LocalizationHelper.CreateCutureInfo(cultureName, "en"))
+        ret.Message = GetLocalizedResultText(ret.ResultCode, ret.Message, True, False, CreateCutureInfo(cultureName, "en"))
         Return ret
     End Function
 
@@ -64,7 +64,7 @@ Public Class ResultMessageHelper
     End Function
     Public Shared Function GetLocalizedResultText(result As BooleanResult, includeDetailedMessage As Boolean, cultureName As String) As String
 
-        Return GetLocalizedResultText(result.ResultCode, result.Message, True, includeDetailedMessage, LocalizationHelper.CreateCutureInfo(cultureName, "en"))
+        Return GetLocalizedResultText(result.ResultCode, result.Message, True, includeDetailedMessage, CreateCutureInfo(cultureName, "en"))
 
 
     End Function
@@ -81,11 +81,11 @@ Public Class ResultMessageHelper
 
 
     Public Shared Function GetLocalizedResultText(resultCode As Integer, cultureName As String) As String
-        Return GetLocalizedResultText(resultCode, "", True, False, LocalizationHelper.CreateCutureInfo(cultureName, "en"))
+        Return GetLocalizedResultText(resultCode, "", True, False, CreateCutureInfo(cultureName, "en"))
     End Function
 
     Public Shared Function GetLocalizedResultText(resultCode As Integer, message As String, cultureName As String) As String
-        Return GetLocalizedResultText(resultCode, message, True, False, LocalizationHelper.CreateCutureInfo(cultureName, "en"))
+        Return GetLocalizedResultText(resultCode, message, True, False, CreateCutureInfo(cultureName, "en"))
     End Function
 
     Public Shared Function GetLocalizedResultText(resultCode As Integer, resultMessage As String, hideUnsafeMessage As Boolean, includeDetailedMessage As Boolean, culture As CultureInfo) As String
@@ -103,16 +103,16 @@ Public Class ResultMessageHelper
 
             Dim msg As String = ""
             If culture IsNot Nothing Then
-                msg = Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionServerResultStringResource.ResourceManager.GetString(mainCommonResultCode.ToString(), culture)
+                msg = Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionClientResultStringResource.ResourceManager.GetString(mainCommonResultCode.ToString(), culture)
 
                 ' A blank result for the requested culture is retried with the thread's current UI
                 ' culture.
                 If String.IsNullOrWhiteSpace(msg) Then
-                    msg = Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionServerResultStringResource.ResourceManager.GetString(mainCommonResultCode.ToString())
+                    msg = Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionClientResultStringResource.ResourceManager.GetString(mainCommonResultCode.ToString())
 
                 End If
             Else
-                msg = Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionServerResultStringResource.ResourceManager.GetString(mainCommonResultCode.ToString())
+                msg = Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionClientResultStringResource.ResourceManager.GetString(mainCommonResultCode.ToString())
 
             End If
 
@@ -130,7 +130,7 @@ Public Class ResultMessageHelper
                 If includeDetailedMessage Then
                     ' The raw message goes on its own line through the DetailedMessage template,
                     ' such as "<text>", a newline, then "Detailed Message: <raw>".
-                    msg = String.Concat(msg, Environment.NewLine, StringHelper.SafeStringFormat(Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionServerResultStringResource.DetailedMessage, resultMessage))
+                    msg = String.Concat(msg, Environment.NewLine, StringHelper.SafeStringFormat(Global.BridaTix.Client.Shared.BridaTix.Client.Shared.Resources.LiveCaptionClientResultStringResource.DetailedMessage, resultMessage))
 
                 End If
 
