@@ -398,7 +398,7 @@ Public Class SelectAudioInputDeviceDialog
 #End Region
 
     Private Sub DisposeAudioCaptureControl()
-        If localAudioCapture IsNot Nothing AndAlso localAudioCapture.Status = VFVideoCaptureStatus.Free Then
+        If localAudioCapture IsNot Nothing AndAlso localAudioCapture.Status = VFVideoCaptureStatus.Playing Then
             localAudioCapture.Stop()
         End If
     End Sub
@@ -510,6 +510,7 @@ Public Class SelectAudioInputDeviceDialog
     End Sub
 
     Private Sub btnShowAudioSettingDialog_Click(sender As Object, e As RoutedEventArgs) Handles btnShowAudioSettingDialog.Click
+        localAudioCapture.Audio_CaptureDevice_SettingsDialog_Show(New Interop.WindowInteropHelper(Me).Handle, CType(cboAudioInputDevice.SelectedItem, AudioDevice).DeviceName)
     End Sub
 
 #Region "Save or load recent settings from last use."

@@ -1208,11 +1208,11 @@ Partial Public Class SelectWebcamDialog
     End Sub
 
     Private Sub btnShowAudioSettingDialog_Click(sender As Object, e As RoutedEventArgs) Handles btnShowAudioSettingDialog.Click
-
+        localVideoCapture.Audio_CaptureDevice_SettingsDialog_Show(New Interop.WindowInteropHelper(Me).Handle, CType(Me.cboAudioInputDevice.SelectedItem, AudioDevice).DeviceName)
     End Sub
 
     Private Sub chkEnableAudioRecording_Checked(sender As Object, e As RoutedEventArgs) Handles chkEnableAudioRecording.Checked
-
+        Me.chkPlayAudio.IsEnabled = Me.chkEnableAudioRecording.IsChecked
     End Sub
 
     Private Sub chkEnableAudioRecording_Unchecked(sender As Object, e As RoutedEventArgs) Handles chkEnableAudioRecording.Unchecked

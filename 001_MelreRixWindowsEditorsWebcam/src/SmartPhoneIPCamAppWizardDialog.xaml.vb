@@ -171,7 +171,7 @@ Public Class SmartPhoneIPCamAppWizardDialog
             ' Failure to open the store page, for example with no handler for the URL, is
             ' shown as a message instead of escaping the handler.
             Try
-                Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(DirectCast(lstApps.SelectedItem, SmartPhoneIPCamAppInfo).AppStoreUrl))
+                Process.Start(New ProcessStartInfo(DirectCast(lstApps.SelectedItem, SmartPhoneIPCamAppInfo).AppStoreUrl))
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try

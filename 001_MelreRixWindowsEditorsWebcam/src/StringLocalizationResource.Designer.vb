@@ -215,4 +215,178 @@ Friend Class StringLocalizationResource
             Return ResourceManager.GetString("Title_LoadPreset", resourceCulture)
         End Get
     End Property
+    
+    Public Shared ReadOnly Property GroupHeader_DetailsIPCamSetting() As String
+        Get
+            Return ResourceManager.GetString("GroupHeader_DetailsIPCamSetting", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property GroupHeader_ExtraAudioSettings() As String
+        Get
+            Return ResourceManager.GetString("GroupHeader_ExtraAudioSettings", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property GroupHeader_LocalCamera() As String
+        Get
+            Return ResourceManager.GetString("GroupHeader_LocalCamera", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property GroupHeader_NetworkCamera() As String
+        Get
+            Return ResourceManager.GetString("GroupHeader_NetworkCamera", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property Msg_PleaseWait() As String
+        Get
+            Return ResourceManager.GetString("Msg_PleaseWait", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_AudioInputDevice() As String
+        Get
+            Return ResourceManager.GetString("TEXT_AudioInputDevice", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_AudioInputFormat() As String
+        Get
+            Return ResourceManager.GetString("TEXT_AudioInputFormat", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_Cancel() As String
+        Get
+            Return ResourceManager.GetString("TEXT_Cancel", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_CheckSignal() As String
+        Get
+            Return ResourceManager.GetString("TEXT_CheckSignal", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_EnableAudio() As String
+        Get
+            Return ResourceManager.GetString("TEXT_EnableAudio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_IPCameraURL() As String
+        Get
+            Return ResourceManager.GetString("TEXT_IPCameraURL", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkAuthInfoPassword() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkAuthInfoPassword", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkAuthInfoUserId() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkAuthInfoUserId", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkEngine() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkEngine", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkEngine_Auto() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkEngine_Auto", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkEngine_HTTP() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkEngine_HTTP", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkEngine_MMS() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkEngine_MMS", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_NetworkEngine_RTSP() As String
+        Get
+            Return ResourceManager.GetString("TEXT_NetworkEngine_RTSP", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_OK() As String
+        Get
+            Return ResourceManager.GetString("TEXT_OK", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_PlayAudio() As String
+        Get
+            Return ResourceManager.GetString("TEXT_PlayAudio", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_Setting() As String
+        Get
+            Return ResourceManager.GetString("TEXT_Setting", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_SetupIPCamConnection() As String
+        Get
+            Return ResourceManager.GetString("TEXT_SetupIPCamConnection", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_VideoInputDevice() As String
+        Get
+            Return ResourceManager.GetString("TEXT_VideoInputDevice", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property TEXT_VideoInputFormat() As String
+        Get
+            Return ResourceManager.GetString("TEXT_VideoInputFormat", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property Text_LoadIPCamInfo() As String
+        Get
+            Return ResourceManager.GetString("Text_LoadIPCamInfo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property Text_SaveIPCamInfo() As String
+        Get
+            Return ResourceManager.GetString("Text_SaveIPCamInfo", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property Text_SmartPhoneAppWizard() As String
+        Get
+            Return ResourceManager.GetString("Text_SmartPhoneAppWizard", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property Tooltip_BtnStartPreview() As String
+        Get
+            Return ResourceManager.GetString("Tooltip_BtnStartPreview", resourceCulture)
+        End Get
+    End Property
+    
+    Public Shared ReadOnly Property Tooltip_BtnStopPreview() As String
+        Get
+            Return ResourceManager.GetString("Tooltip_BtnStopPreview", resourceCulture)
+        End Get
+    End Property
 End Class

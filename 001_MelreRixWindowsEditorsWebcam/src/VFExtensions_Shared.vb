@@ -7,12 +7,14 @@ Module VFExtensions_Shared
 	''' The match ignores case, unlike the exact, case-sensitive match used for the selected-device
 	''' lookups below.
 	''' </summary>
+	<Runtime.CompilerServices.Extension>
 	Friend Function IsDecklinkDevice(ByRef VideoCaptureControl As VideoCapture, deviceName As String) As Boolean
 		Dim enumResult = From d As DecklinkDeviceInfo In VideoCaptureControl.Decklink_CaptureDevices Where d.Name.ToLower() = deviceName.ToLower()
 		Dim result As Boolean = enumResult.Select(Function(d) d).FirstOrDefault() IsNot Nothing
 		Return result
 	End Function
 
+	<Runtime.CompilerServices.Extension>
 	Friend Function GetVideoCaptureDevices(ByRef captureControl As VideoCapture) As List(Of String)
 		Return GetVideoCaptureDevices(captureControl, True)
 	End Function
@@ -38,6 +40,7 @@ Module VFExtensions_Shared
 		Return list
 	End Function
 
+	<Runtime.CompilerServices.Extension>
 	Friend Function GetAudioCaptureDevices(ByRef captureControl As VideoCapture) As List(Of String)
 		Dim list As New List(Of String)
 
@@ -52,6 +55,7 @@ Module VFExtensions_Shared
 	''' Returns Nothing when the control is missing, no device is selected, or no listed device has
 	''' exactly the selected name.
 	''' </summary>
+	<Runtime.CompilerServices.Extension>
 	Friend Function GetCurrentVideoCaptureDeviceInfo(ByRef captureControl As VideoCapture) As VideoCaptureDeviceInfo
 		If captureControl Is Nothing Then Return Nothing
 		If String.IsNullOrWhiteSpace(captureControl.Video_CaptureDevice) Then Return Nothing
@@ -61,6 +65,7 @@ Module VFExtensions_Shared
 		Return currentDevice
 	End Function
 
+	<Runtime.CompilerServices.Extension>
 	Friend Function GetCurrentAudioCaptureDeviceInfo(ByRef captureControl As VideoCapture) As AudioCaptureDeviceInfo
 		If captureControl Is Nothing Then Return Nothing
 		If String.IsNullOrWhiteSpace(captureControl.Audio_CaptureDevice) Then Return Nothing
@@ -74,6 +79,7 @@ Module VFExtensions_Shared
 	''' Returns an empty list rather than Nothing when there is no control, no selected device, or
 	''' no exact name match.
 	''' </summary>
+	<Runtime.CompilerServices.Extension>
 	Friend Function GetCurrentAudioFormats(ByRef captureControl As VideoCapture) As List(Of String)
 		If captureControl Is Nothing Then Return New List(Of String)()
 		If String.IsNullOrWhiteSpace(captureControl.Audio_CaptureDevice) Then Return New List(Of String)()

@@ -164,7 +164,7 @@ Public Class AudioInputDeviceInfo
 
     Public ReadOnly Property IsDisplayNameAssigned As Boolean
         Get
-            Return String.IsNullOrWhiteSpace(_displayName)
+            Return Not String.IsNullOrWhiteSpace(_displayName)
         End Get
     End Property
 
