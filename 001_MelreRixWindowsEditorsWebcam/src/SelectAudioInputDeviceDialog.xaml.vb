@@ -176,15 +176,14 @@ Public Class SelectAudioInputDeviceDialog
     End Sub
 
     Private Sub SelectAudioInputDeviceDialog_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        DisposeAudioCaptureControl()
     End Sub
 
     Private Function InitializeUI() As Boolean
         ' ParentAppID must be set before the dialog loads, because it names the registry value
         ' that is read here.
         _lastAudioDeviceInfo = LoadLastLocalAudioDeviceInfo()
-        InitializeUIForLocalAudioDevice()
-
-        Return True
+        Return InitializeUIForLocalAudioDevice()
     End Function
 
     Private Function InitializeUIForLocalAudioDevice() As Boolean
@@ -477,7 +476,7 @@ Public Class SelectAudioInputDeviceDialog
         If cboAdditionalAudioInput.Items.Count > 0 Then
             If _lastAudioDeviceInfo IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(_lastAudioDeviceInfo.AdditionalAudioDeviceName) Then
                 Dim itm As AudioDevice = (From itm1 As AudioDevice In cboAdditionalAudioInput.Items.Cast(Of Object)()
-                                          Where itm1.DisplayName.ToLower() = _lastAudioDeviceInfo.AdditionalAudioDeviceName.ToLower()
+                                          Where itm1.DeviceName.ToLower() = _lastAudioDeviceInfo.AdditionalAudioDeviceName.ToLower()
                                           Select itm1).FirstOrDefault()
                 If itm IsNot Nothing Then
                     cboAdditionalAudioInput.SelectedItem = itm

@@ -545,6 +545,7 @@ Partial Public Class SelectWebcamDialog
             .EngineType = CInt(CType(Me.cboEngineType.SelectedItem, ComboBoxItem).Tag)
             .UserID = Me.txtUserID.Text
             .Password = Me.txtPassword.Password
+            .AudioInputEnabled = Me.chkEnableCaptureIPCamAudio.IsChecked.Value
             If .StreamingURL.StartsWith("mms://") Then
                 .EngineType = 5 'MMS streams use the MMS engine
             End If
@@ -569,9 +570,9 @@ Partial Public Class SelectWebcamDialog
 
             ' A preset's audio flag is honoured only while audio input is allowed.
             If _audioInputAllowed Then
-                Me.chkEnableAudioRecording.IsChecked = info.AudioInputEnabled
+                Me.chkEnableCaptureIPCamAudio.IsChecked = info.AudioInputEnabled
             Else
-                Me.chkEnableAudioRecording.IsChecked = False
+                Me.chkEnableCaptureIPCamAudio.IsChecked = False
             End If
 
 
@@ -584,39 +585,41 @@ Partial Public Class SelectWebcamDialog
     ''' </summary>
     Private Sub btnOK_Click(sender As Object, e As RoutedEventArgs) Handles btnOK.Click
         If CheckUI() Then
-            _localCameraDevice = New LocalCameraDeviceInfo()
-            With _localCameraDevice
-                .DeviceName = CType(Me.cboVideoInputDevice.SelectedItem, VideoDevice).DeviceName
-                .InputFormat = Me.cbVideoInputFormat.Text
-                Try
-                    ' A frame rate that is missing or does not parse falls back to 30.
-                    .FrameRate = Double.Parse(CType(Me.cboFrameRate.SelectedItem, String))
-                Catch ex As Exception
-                    .FrameRate = 30
-                End Try
+            If Me.cboVideoInputDevice.SelectedItem IsNot Nothing Then
+                _localCameraDevice = New LocalCameraDeviceInfo()
+                With _localCameraDevice
+                    .DeviceName = CType(Me.cboVideoInputDevice.SelectedItem, VideoDevice).DeviceName
+                    .InputFormat = Me.cbVideoInputFormat.Text
+                    Try
+                        ' A frame rate that is missing or does not parse falls back to 30.
+                        .FrameRate = Double.Parse(CType(Me.cboFrameRate.SelectedItem, String))
+                    Catch ex As Exception
+                        .FrameRate = 30
+                    End Try
 
-                .AudioInputEnabled = Me.chkEnableAudioRecording.IsChecked.Value
-                If Me.cboAudioInputDevice.SelectedItem IsNot Nothing Then
-                    .AudioDeviceName = CType(Me.cboAudioInputDevice.SelectedItem, AudioDevice).DeviceName
-                Else
-                    .AudioDeviceName = ""
-                End If
+                    .AudioInputEnabled = Me.chkEnableAudioRecording.IsChecked.Value
+                    If Me.cboAudioInputDevice.SelectedItem IsNot Nothing Then
+                        .AudioDeviceName = CType(Me.cboAudioInputDevice.SelectedItem, AudioDevice).DeviceName
+                    Else
+                        .AudioDeviceName = ""
+                    End If
 
-                If Me.cboAudioInputFormat.SelectedItem IsNot Nothing Then
-                    .AudioInputFormat = CType(Me.cboAudioInputFormat.SelectedItem, String)
-                Else
-                    .AudioInputFormat = Nothing
-                End If
+                    If Me.cboAudioInputFormat.SelectedItem IsNot Nothing Then
+                        .AudioInputFormat = CType(Me.cboAudioInputFormat.SelectedItem, String)
+                    Else
+                        .AudioInputFormat = Nothing
+                    End If
 
-                .UseBestAudioInputFormat = Me.chkUseBestAudio.IsChecked.Value
+                    .UseBestAudioInputFormat = Me.chkUseBestAudio.IsChecked.Value
 
-                If Me.cboAdditionalAudioInput.SelectedItem IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(CType(Me.cboAdditionalAudioInput.SelectedItem, AudioDevice).DeviceName) Then
-                    .AdditionalAudioDeviceName = CType(Me.cboAdditionalAudioInput.SelectedItem, AudioDevice).DeviceName
-                Else
-                    .AdditionalAudioDeviceName = ""
-                End If
+                    If Me.cboAdditionalAudioInput.SelectedItem IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(CType(Me.cboAdditionalAudioInput.SelectedItem, AudioDevice).DeviceName) Then
+                        .AdditionalAudioDeviceName = CType(Me.cboAdditionalAudioInput.SelectedItem, AudioDevice).DeviceName
+                    Else
+                        .AdditionalAudioDeviceName = ""
+                    End If
 
-            End With
+                End With
+            End If
 
             _networkCameraDevice = New NetworkCameraDeviceInfo()
             ApplyUIToNetworkInfo(_networkCameraDevice)
@@ -861,7 +864,7 @@ Partial Public Class SelectWebcamDialog
             Catch ex As Exception
                 MessageBox.Show(ex.Message, StringLocalizationResource.TEXT_Warning, MessageBoxButton.OK, MessageBoxImage.Error)
                 _isWebcamPreviewStarted = False
-                Me.tabitemNetwork.IsEnabled = False
+                Me.tabitemNetwork.IsEnabled = True
             End Try
         End If
     End Sub
@@ -1173,7 +1176,7 @@ Partial Public Class SelectWebcamDialog
                 If _lastLocalCameraInfo IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(_lastLocalCameraInfo.AdditionalAudioDeviceName) Then
                     'if the last camera is selected and the last local camera info is not nothing,
                     ' then select the previously selected additional audio device name.
-                    Dim additionalAudioInput = (From itm As AudioDevice In Me.cboAdditionalAudioInput.Items Where itm.DisplayName.ToLower = _lastLocalCameraInfo.AdditionalAudioDeviceName.ToLower).FirstOrDefault()
+                    Dim additionalAudioInput = (From itm As AudioDevice In Me.cboAdditionalAudioInput.Items Where itm.DeviceName.ToLower = _lastLocalCameraInfo.AdditionalAudioDeviceName.ToLower).FirstOrDefault()
                     If additionalAudioInput IsNot Nothing Then
                         Me.cboAdditionalAudioInput.SelectedItem = additionalAudioInput
                     Else
@@ -1212,7 +1215,8 @@ Partial Public Class SelectWebcamDialog
     End Sub
 
     Private Sub chkEnableAudioRecording_Checked(sender As Object, e As RoutedEventArgs) Handles chkEnableAudioRecording.Checked
-        Me.chkPlayAudio.IsEnabled = Me.chkEnableAudioRecording.IsChecked
+        ' This runs inside InitializeComponent, before chkPlayAudio exists; it starts enabled.
+        If Me.chkPlayAudio IsNot Nothing Then Me.chkPlayAudio.IsEnabled = Me.chkEnableAudioRecording.IsChecked
     End Sub
 
     Private Sub chkEnableAudioRecording_Unchecked(sender As Object, e As RoutedEventArgs) Handles chkEnableAudioRecording.Unchecked
@@ -1314,7 +1318,7 @@ Partial Public Class SelectWebcamDialog
 
 #Region "Unloading"
     Private Sub SelectWebcamDialog_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
-
+        DisposeVideoCaptureControl()
     End Sub
 #End Region
 

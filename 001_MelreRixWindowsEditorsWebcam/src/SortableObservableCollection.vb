@@ -38,10 +38,10 @@ Public Class SortableObservableCollection(Of T)
 	Private Sub InternalSort(sortedItems As IEnumerable(Of T))
 		Dim sortedItemsList = sortedItems.ToList()
 
-		For Each item As T In sortedItemsList
+		For i As Integer = 0 To sortedItemsList.Count - 1
 			' Each item is moved to its sorted index in turn, and every Move raises its own
-			' notification.
-			Move(MyBase.IndexOf(item), sortedItemsList.IndexOf(item))
+			' notification. Items before i are in place, so equal items are looked up from i on.
+			Move(Me.Items.Skip(i).ToList().IndexOf(sortedItemsList(i)) + i, i)
 		Next
 	End Sub
 

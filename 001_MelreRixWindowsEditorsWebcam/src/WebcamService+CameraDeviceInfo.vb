@@ -120,11 +120,13 @@ Public Class AudioInputDeviceInfo
                 Dim sampleRateField As String = (From x In splitArays Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("hz") Select x).FirstOrDefault()
                 If Not String.IsNullOrWhiteSpace(sampleRateField) Then
                     ' "khz" is stripped before "hz", so no "k" is left in front of the number.
-                    Int32.TryParse(sampleRateField.ToLower().Replace("khz", "").Replace("hz", "").Trim(), _sampleRate)
+                    Dim sampleRateValue As Decimal
+                    Decimal.TryParse(sampleRateField.ToLower().Replace("khz", "").Replace("hz", "").Trim(), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, sampleRateValue)
                     ' Only the spaced form is scaled. "48 KHz" parses to 48, which becomes 48000.
                     If (sampleRateField.ToLower().Contains(" khz")) Then
-                        _sampleRate *= 1000
+                        sampleRateValue *= 1000
                     End If
+                    _sampleRate = CInt(sampleRateValue)
                 End If
 
                 ''''''''''''''''''''''''''''''''''

@@ -20,8 +20,11 @@ Public Class WebcamTests
         Assert.Equal(1, info.ChannelCount)
         Assert.Equal(8, info.SampleBits)
 
+        info.AudioInputFormat = "2 channels, 16 bits, 44.1 KHz, PCM"
+        Assert.Equal(44100, info.SampleRate)
+
         info.AudioInputFormat = " "
-        Assert.Equal(22050, info.SampleRate)
+        Assert.Equal(44100, info.SampleRate)
         Assert.Equal(44100, New AudioInputDeviceInfo().SampleRate)
     End Sub
 
@@ -86,6 +89,12 @@ Public Class WebcamTests
         Assert.Equal({"c", "b", "a"}, devices.Select(Function(d) d.DeviceName))
         Assert.True(added > 0)
         Assert.Throws(Of ArgumentNullException)(Sub() devices.AddRange(Nothing))
+
+        Dim withEqualItems As New SortableObservableCollection(Of Integer)({3, 1, 3, 1, 2})
+        withEqualItems.Sort(Function(n) n, True)
+        Assert.Equal({1, 1, 2, 3, 3}, withEqualItems)
+        withEqualItems.Sort(Function(n) n, False)
+        Assert.Equal({3, 3, 2, 1, 1}, withEqualItems)
     End Sub
 
     <Fact>
