@@ -41,7 +41,7 @@ Module Program
             Case "result"
                 Dim names = {"CODE", "MESSAGE", "CULTURE"}
                 If args.Length < 4 Then Return Fail("result: " & names(args.Length - 1) & " is missing")
-                Console.WriteLine(BridaTix.Client.Shared.ResultMessageHelper.GetLocalizedResultText(CInt(args(1)), args(2), True, True, New CultureInfo(args(3))))
+                Console.WriteLine(BridaTix.Client.Shared.ResultMessageHelper.GetLocalizedResultText(CInt(args(1)), args(2), True, True, BridaTix.Client.Shared.ResultMessageHelper.CreateCutureInfo(args(3), "en")))
             Case "voice"
                 If args.Length < 2 Then Return Fail("voice: NAME is missing")
                 If args.Length < 3 Then Return Fail("voice: LOCALE is missing")

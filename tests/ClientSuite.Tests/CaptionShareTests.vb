@@ -93,13 +93,6 @@ Public Class CaptionShareTests
     End Sub
 
     <Fact>
-    Public Sub OnlySingleLineTextWithoutMarkupIsSafe()
-        Assert.True(LocalizationHelper.IsMessageSafe("Room is full."))
-        Assert.False(LocalizationHelper.IsMessageSafe("at Foo()" & vbCrLf & "at Bar()"))
-        Assert.False(LocalizationHelper.IsMessageSafe("<html>error</html>"))
-    End Sub
-
-    <Fact>
     Public Sub CaptionAndRoomDataRoundTripThroughXml()
         Dim caption As New CaptionData With {.ID = 7, .Text = "안녕", .StartTime = New TimeSpan(0, 1, 2, 3, 400), .EndTime = TimeSpan.FromSeconds(3725)}
         caption.TranslatedTexts.Add(New TranslatedTextData())

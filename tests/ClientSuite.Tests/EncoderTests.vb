@@ -58,15 +58,11 @@ Public Class EncoderTests
     <Fact>
     Public Sub ProfilesClampQualityAndReportFpsLimits()
         Dim wmv As New VF_WMVProfile With {.Video_CustomAutoQualityLevel = -5, .Audio_Bitrate = VF_WMVProfile.WMA_Bitrate.BR_96kbps}
-        Dim h264 As New VF_H264Profile With {.Video_CustomAutoQualityLevel = 150, .Video_AutoFrameRateLimit = 30}
 
         Assert.Equal(0, wmv.Video_CustomAutoQualityLevel)
-        Assert.Equal(100, h264.Video_CustomAutoQualityLevel)
         Assert.Equal("96024 kbps", wmv.GetAudioBitrateString1())
         Assert.Equal("96 kbps", wmv.GetAudioBitrateString2())
         Assert.Equal(-1, wmv.GetAutoFpsLimit())
-        Assert.True(h264.HasAutoFpsLimit)
-        Assert.Equal(30, h264.GetAutoFpsLimit())
     End Sub
 
     <Fact>

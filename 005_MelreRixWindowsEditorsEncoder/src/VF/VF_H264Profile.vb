@@ -53,18 +53,6 @@ Namespace VF
 		Public Property EncoderType() As EnumH264EncoderType
 
 		Public Property Audio_AAC_Bitrate() As Integer
-
-		''' <summary>
-		''' Defaults match VF_WMVProfile: auto quality on at Low, no limits, 128 kbps audio.
-		''' </summary>
-		Public Sub New()
-			Video_AutoQualityEnabled = True
-			Video_AutoQualityLevel = EnumAutoQualityLevel.Low
-			Video_AutoBitrateLimit = -1
-			Video_AutoFrameRateLimit = -1.0
-			_customAutoQualityLevel = 50
-			Audio_AAC_Bitrate = 128
-		End Sub
 	End Class
 
 End Namespace
