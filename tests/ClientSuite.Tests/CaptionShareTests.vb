@@ -93,6 +93,17 @@ Public Class CaptionShareTests
     End Sub
 
     <Fact>
+    Public Sub OnlyFailedResultsAreRewrittenAndUnknownCulturesFallBack()
+        Assert.Equal("raw", ResultMessageHelper.SetLocalizedSafeResultMessage(New BooleanResult(True, "raw", 0), "ko").Message)
+        Assert.Equal("성공", ResultMessageHelper.SetLocalizedSafeResultMessage(New BooleanResult(False, "raw", 0), "ko").Message)
+        Assert.Equal("성공", ResultMessageHelper.CreateLocalizedBooleanResult(True, "raw", 0, "zz-ZZ").Message)
+
+        Dim query = ResultMessageHelper.CreateLocalizedGenericQueryResult(Of String)(New BooleanResult(False, "raw", -12345), "en")
+        Assert.False(query.Result)
+        Assert.Equal("raw", query.Message)
+    End Sub
+
+    <Fact>
     Public Sub CaptionAndRoomDataRoundTripThroughXml()
         Dim caption As New CaptionData With {.ID = 7, .Text = "안녕", .StartTime = New TimeSpan(0, 1, 2, 3, 400), .EndTime = TimeSpan.FromSeconds(3725)}
         caption.TranslatedTexts.Add(New TranslatedTextData())
