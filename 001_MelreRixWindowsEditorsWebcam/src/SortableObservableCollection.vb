@@ -41,7 +41,7 @@ Public Class SortableObservableCollection(Of T)
 		For i As Integer = 0 To sortedItemsList.Count - 1
 			' Each item is moved to its sorted index in turn, and every Move raises its own
 			' notification. Items before i are in place, so equal items are looked up from i on.
-			Move(Me.Items.Skip(i).ToList().IndexOf(sortedItemsList(i)) + i, i)
+			Move(Me.Items.ToList().IndexOf(sortedItemsList(i), i), i)
 		Next
 	End Sub
 
