@@ -54,6 +54,9 @@ Public Class NetworkCameraDeviceInfo
         If Me Is obj Then
             Return True
         End If
+        If obj Is Nothing Then
+            Return False
+        End If
 
         If Me.StreamingURL = obj.StreamingURL _
             AndAlso Me.EngineType = obj.EngineType _

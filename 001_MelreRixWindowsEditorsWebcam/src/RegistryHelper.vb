@@ -28,7 +28,7 @@ Friend Class RegistryHelper
 		Dim key = rootRegistry.OpenSubKey(subKey, writeable)
 		If key Is Nothing Then
 			Try
-				rootRegistry.CreateSubKey(subKey)
+				rootRegistry.CreateSubKey(subKey).Close()
 			Catch ex As Exception
 				Return Nothing
 			End Try
@@ -66,10 +66,12 @@ Friend Class RegistryHelper
 			Return False
 		End If
 
-		' Integer and Long values are written as DWORD and strings as REG_SZ. Other types use the
-		' kind the registry API infers from the value.
-		If GetType(T) Is GetType(Integer) OrElse GetType(T) Is GetType(Long) Then
+		' Integer values are written as DWORD, Long values as QWORD and strings as REG_SZ. Other
+		' types use the kind the registry API infers from the value.
+		If GetType(T) Is GetType(Integer) Then
 			key.SetValue(name, value, RegistryValueKind.DWord)
+		ElseIf GetType(T) Is GetType(Long) Then
+			key.SetValue(name, value, RegistryValueKind.QWord)
 		ElseIf GetType(T) Is GetType(String) Then
 			key.SetValue(name, value, RegistryValueKind.[String])
 		Else
@@ -111,12 +113,13 @@ Friend Class RegistryHelper
 	Friend Shared Function DeleteValue(rootRegistry As RegistryKey, subKey As String, name As String) As Boolean
 		' Any failure returns False, including a value name that does not exist.
 		Try
-			Dim key = OpenSubKey(rootRegistry, subKey, True)
-			If key Is Nothing Then
-				Return False
-			End If
+			Using key = OpenSubKey(rootRegistry, subKey, True)
+				If key Is Nothing Then
+					Return False
+				End If
 
-			key.DeleteValue(name)
+				key.DeleteValue(name)
+			End Using
 		Catch e As Exception
 			Return False
 		End Try

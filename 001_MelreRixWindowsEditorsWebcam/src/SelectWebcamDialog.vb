@@ -814,8 +814,8 @@ Partial Public Class SelectWebcamDialog
     ''' When nothing is selected, the capture format is cleared.
     ''' </summary>
     Private Sub cbVideoInputFormat_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles cbVideoInputFormat.SelectionChanged
-        If cbVideoInputFormat.SelectedIndex <> -1 AndAlso e IsNot Nothing AndAlso e.AddedItems.Count > 0 Then
-            localVideoCapture.Video_CaptureFormat = e.AddedItems(0).ToString()
+        If cbVideoInputFormat.SelectedIndex <> -1 Then
+            localVideoCapture.Video_CaptureFormat = cbVideoInputFormat.SelectedItem.ToString()
         Else
             localVideoCapture.Video_CaptureFormat = String.Empty
         End If
@@ -871,7 +871,7 @@ Partial Public Class SelectWebcamDialog
 
     Private Sub btnStopPreview_Click(sender As Object, e As RoutedEventArgs) Handles btnStopPreview.Click
         localVideoCapture.Stop()
-        _isWebcamPreviewStarted = True
+        _isWebcamPreviewStarted = False
         ' Stopping re-enables the other tab.
         Me.tabitemNetwork.IsEnabled = True
         VisualStateManager.GoToElementState(LayoutRoot, "WebcamPreviewStopped", True)
@@ -952,7 +952,7 @@ Partial Public Class SelectWebcamDialog
 
     Private Sub btnStopPreview_Network_Click(sender As Object, e As RoutedEventArgs) Handles btnStopPreview_Network.Click
         networkVideoCapture.Stop()
-        _isWebcamPreviewStarted = True
+        _isWebcamPreviewStarted = False
         Me.tabitemLocal.IsEnabled = True
         VisualStateManager.GoToElementState(LayoutRoot, "WebcamPreviewStopped", True)
     End Sub

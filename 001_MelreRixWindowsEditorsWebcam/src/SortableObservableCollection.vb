@@ -54,8 +54,10 @@ Public Class SortableObservableCollection(Of T)
 			Me.Items.Add(item)
 		Next
 
-		' Items bypass per-item events, and a single Add notification covers the batch. items must
-		' also implement the non-generic IList, or the cast throws.
-		OnCollectionChanged(New NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Add, DirectCast(items, System.Collections.IList)))
+		' Items bypass per-item events, and a single Reset notification covers the batch, since
+		' WPF collection views reject an Add of several items. Count and the indexer change too.
+		OnPropertyChanged(New ComponentModel.PropertyChangedEventArgs("Count"))
+		OnPropertyChanged(New ComponentModel.PropertyChangedEventArgs("Item[]"))
+		OnCollectionChanged(New NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset))
 	End Sub
 End Class

@@ -131,7 +131,9 @@ Public Class AudioInputDeviceInfo
 
                 ''''''''''''''''''''''''''''''''''
                 ''''''  -  Parse Audio Data Type - Don't have more options than what DirectShow gives (ie. PCM)
-                _audioDataType = splitArays.First().Trim()
+                ' The data type is the field that is none of the above, wherever it stands.
+                Dim dataTypeField As String = (From x In splitArays Where Not x.ToLower().Contains("channel") AndAlso Not x.ToLower().Contains("bit") AndAlso Not x.ToLower().Contains("hz") Select x).FirstOrDefault()
+                _audioDataType = If(dataTypeField, splitArays.First()).Trim()
             End If
 
         End If
@@ -376,8 +378,9 @@ Public Class LocalCameraDeviceInfo
     ''' <param name="str"></param>
     ''' <returns></returns>
     Public Shared Function GetVideoCaptureSizeFromInputFormatString(str As String) As System.Windows.Size
-        ' Keeps only the first token before any comma or space. "1280x720, 30 fps" becomes
-        ' "1280x720".
+        ' "1280 × 720" and "640 x 480" are first joined to "1280x720" and "640x480". Then only the
+        ' first token before any comma or space is kept. "1280x720, 30 fps" becomes "1280x720".
+        str = str.Replace("×", "x").Replace(" x ", "x")
         If str.Contains(",") OrElse str.Contains(" ") Then
             str = str.Split(","c, " "c)(0).Trim()
         End If
@@ -405,6 +408,8 @@ Public Class LocalCameraDeviceInfo
     Public Shared Function GetVideoCaptureDrawingSizeFromInputFormatString(str As String) As System.Drawing.Size
         ' The System.Drawing twin of the method above. Keep both parsers in step. Here Nothing
         ' yields Size.Empty.
+        ' "1280 × 720" and "640 x 480" are first joined to "1280x720" and "640x480".
+        str = str.Replace("×", "x").Replace(" x ", "x")
         If str.Contains(",") OrElse str.Contains(" ") Then
             str = str.Split(","c, " "c)(0).Trim()
         End If

@@ -22,6 +22,7 @@ Public Class WebcamTests
 
         info.AudioInputFormat = "2 channels, 16 bits, 44.1 KHz, PCM"
         Assert.Equal(44100, info.SampleRate)
+        Assert.Equal("PCM", info.AudioDataType)
 
         info.AudioInputFormat = " "
         Assert.Equal(44100, info.SampleRate)
@@ -51,7 +52,8 @@ Public Class WebcamTests
         Assert.Equal(New Drawing.Size(640, 480), LocalCameraDeviceInfo.GetVideoCaptureDrawingSizeFromInputFormatString("640x480 MJPG"))
         Assert.Equal(Drawing.Size.Empty, LocalCameraDeviceInfo.GetVideoCaptureDrawingSizeFromInputFormatString("VGA"))
         Assert.Equal(New Windows.Size(1920, 1080), New LocalCameraDeviceInfo With {.InputFormat = "1920x1080 YUY2"}.VideoCaptureSize)
-        Assert.Equal(New Windows.Size(1280, 720), New LocalCameraDeviceInfo With {.InputFormat = "640 x 480"}.VideoCaptureSize)
+        Assert.Equal(New Windows.Size(640, 480), New LocalCameraDeviceInfo With {.InputFormat = "640 x 480 24-bit Bitmap"}.VideoCaptureSize)
+        Assert.Equal(New Drawing.Size(1280, 720), LocalCameraDeviceInfo.GetVideoCaptureDrawingSizeFromInputFormatString("1280 × 720, 30 fps"))
         Assert.Equal(New Windows.Size(1280, 720), New LocalCameraDeviceInfo With {.InputFormat = "VGA"}.VideoCaptureSize)
         Assert.Equal(New Windows.Size(1280, 720), New LocalCameraDeviceInfo().VideoCaptureSize)
     End Sub
@@ -95,6 +97,14 @@ Public Class WebcamTests
         Assert.Equal({1, 1, 2, 3, 3}, withEqualItems)
         withEqualItems.Sort(Function(n) n, False)
         Assert.Equal({3, 3, 2, 1, 1}, withEqualItems)
+
+        Dim actions As New List(Of Specialized.NotifyCollectionChangedAction)
+        Dim changedProperties As New List(Of String)
+        AddHandler withEqualItems.CollectionChanged, Sub(s, e) actions.Add(e.Action)
+        AddHandler DirectCast(withEqualItems, ComponentModel.INotifyPropertyChanged).PropertyChanged, Sub(s, e) changedProperties.Add(e.PropertyName)
+        withEqualItems.AddRange({4, 5})
+        Assert.Equal(Specialized.NotifyCollectionChangedAction.Reset, Assert.Single(actions))
+        Assert.Equal({"Count", "Item[]"}, changedProperties)
     End Sub
 
     <Fact>
