@@ -74,10 +74,10 @@ Public Class MultiScreenWindowHelper
                targetWindow.WindowStartupLocation = WindowStartupLocation.Manual
                targetWindow.WindowStartupLocation = WindowStartupLocation.Manual
                'We set the position in advance so we don't see the window flash on the mainscreen at startup.
-               targetWindow.Left = windowWorkingArea.WorkingArea.Left
+               targetWindow.Left = windowWorkingArea.WpfWorkingArea.Left
                ' Pre-position at the target screen's top-left; the Loaded handler does the real
                ' centering.
-               targetWindow.Top = windowWorkingArea.WorkingArea.Top
+               targetWindow.Top = windowWorkingArea.WpfWorkingArea.Top
                Dim loadedInfo = targetWindow.GetType().GetEvent("Loaded")
                ' The location and position changes above remain in effect when False is
                ' returned here.
@@ -121,8 +121,8 @@ Public Class MultiScreenWindowHelper
                ' Other locations treat Left/Top as offsets into the target working area,
                ' clamped so the right edge stays inside. A NaN size counts as 100. E.g. area
                ' 1920 to 3840, Left 100, Width 400 gives Min(2020, 3440) = 2020.
-               targetWindow.Left = Math.Min(windowWorkingArea.WorkingArea.Left + targetWindow.Left, windowWorkingArea.WorkingArea.Right - (If(Not Double.IsNaN(targetWindow.Width), targetWindow.Width, 100)))
-               targetWindow.Top = Math.Min(windowWorkingArea.WorkingArea.Top + targetWindow.Top, windowWorkingArea.WorkingArea.Bottom - (If(Not Double.IsNaN(targetWindow.Height), targetWindow.Height, 100)))
+               targetWindow.Left = Math.Min(windowWorkingArea.WpfWorkingArea.Left + targetWindow.Left, windowWorkingArea.WpfWorkingArea.Right - (If(Not Double.IsNaN(targetWindow.Width), targetWindow.Width, 100)))
+               targetWindow.Top = Math.Min(windowWorkingArea.WpfWorkingArea.Top + targetWindow.Top, windowWorkingArea.WpfWorkingArea.Bottom - (If(Not Double.IsNaN(targetWindow.Height), targetWindow.Height, 100)))
             End If
 
          End If

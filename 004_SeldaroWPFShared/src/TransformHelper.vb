@@ -14,12 +14,13 @@ Public Class TransformHelper
          obj.RenderTransform = Nothing
       End If
 
-      ' RenderTransform must be Nothing, a MatrixTransform or a TransformGroup here, or DirectCast
-      ' throws.
-      Dim group As TransformGroup = DirectCast(obj.RenderTransform, TransformGroup)
+      ' Any other single transform, such as a ScaleTransform set in markup, is wrapped in the new
+      ' group, where it is found and reused.
+      Dim group As TransformGroup = TryCast(obj.RenderTransform, TransformGroup)
       If group Is Nothing Then
          ' Nothing, so we make sure to add it
          group = New TransformGroup()
+         If obj.RenderTransform IsNot Nothing Then group.Children.Add(obj.RenderTransform)
          obj.RenderTransform = group
       End If
 
@@ -45,10 +46,11 @@ Public Class TransformHelper
          obj.RenderTransform = Nothing
       End If
 
-      Dim group As TransformGroup = DirectCast(obj.RenderTransform, TransformGroup)
+      Dim group As TransformGroup = TryCast(obj.RenderTransform, TransformGroup)
       If group Is Nothing Then
          ' Nothing, so we make sure to add it
          group = New TransformGroup()
+         If obj.RenderTransform IsNot Nothing Then group.Children.Add(obj.RenderTransform)
          obj.RenderTransform = group
       End If
 

@@ -35,15 +35,16 @@ Public Class WPFImageHelper
                 Dim memoryStream = New MemoryStream()
                 ' FileShare.ReadWrite lets the file be opened while another process still has
                 ' it open for writing.
-                Dim tempStream = New FileStream(imagePath, FileMode.Open, FileAccess.Read,
+                Using tempStream = New FileStream(imagePath, FileMode.Open, FileAccess.Read,
                     FileShare.ReadWrite)
 
-                ' Copying the file into memory lets the file handle close at once, so the
-                ' bitmap does not keep the file open.
-                memoryStream.SetLength(tempStream.Length)
-                tempStream.Read(memoryStream.GetBuffer(), 0, CInt(tempStream.Length))
-                memoryStream.Flush()
-                tempStream.Close()
+                    ' Copying the file into memory lets the file handle close at once, so the
+                    ' bitmap does not keep the file open, even when reading fails.
+                    memoryStream.SetLength(tempStream.Length)
+                    tempStream.Read(memoryStream.GetBuffer(), 0, CInt(tempStream.Length))
+                    memoryStream.Flush()
+                    tempStream.Close()
+                End Using
 
 
                 Dim bi As New BitmapImage()

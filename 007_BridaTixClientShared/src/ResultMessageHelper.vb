@@ -122,8 +122,9 @@ Public Class ResultMessageHelper
                 Return resultMessage
 
             Else
-                ' Localized text that fails the safety check is returned without the detail line.
-                If hideUnsafeMessage AndAlso Not LocalizationHelper.IsMessageSafe(msg) Then
+                ' A raw message that fails the safety check is kept out: the localized text is
+                ' returned without the detail line.
+                If hideUnsafeMessage AndAlso Not LocalizationHelper.IsMessageSafe(resultMessage) Then
                     Return msg
                 End If
 

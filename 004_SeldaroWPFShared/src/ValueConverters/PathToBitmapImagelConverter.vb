@@ -34,6 +34,8 @@ Namespace ValueConverters
 
             Try
                 img.BeginInit()
+                ' OnLoad reads the whole file in EndInit, so the stream can be closed at once.
+                img.CacheOption = BitmapCacheOption.OnLoad
                 If decodeWidth > 0 Then
                     ' With no DecodePixelHeight set, the height scales to keep the aspect ratio,
                     ' and less memory is used.
@@ -41,8 +43,10 @@ Namespace ValueConverters
 
                 End If
 
-                img.StreamSource = New FileStream(pathString, FileMode.Open, FileAccess.Read)
-                img.EndInit()
+                Using stream As New FileStream(pathString, FileMode.Open, FileAccess.Read)
+                    img.StreamSource = stream
+                    img.EndInit()
+                End Using
 
                 Return img
 
