@@ -41,8 +41,9 @@ Public Class VF_SimpleEncodingSettings
   Public Function ToSerializedString() As String
     ' Enums are written as their integer values. The frame-rate limit is rounded to two decimals,
     ' e.g. 29.97003 becomes 29.97; OutputFrameRate is not rounded. The key H264_EncoderType holds
-    ' EncoderType.
-    Return String.Format("Quality={0},OutputResolution={1},H264_BitRateControl={2},H264_TargetUsage={3},H264_EncoderType={4},CustomQualityLevel={5},H264_Profile={6},Video_AutoBitrateLimit={7},Video_AutoFrameRateLimit={8},OutputFrameRate={9}",
+    ' EncoderType. Numbers are written in the invariant culture, so a decimal comma never splits a
+    ' field.
+    Return String.Format(Globalization.CultureInfo.InvariantCulture, "Quality={0},OutputResolution={1},H264_BitRateControl={2},H264_TargetUsage={3},H264_EncoderType={4},CustomQualityLevel={5},H264_Profile={6},Video_AutoBitrateLimit={7},Video_AutoFrameRateLimit={8},OutputFrameRate={9}",
                          CInt(Quality), CInt(OutputResolution), CInt(H264_BitRateControl), CInt(H264_TargetUsage), CInt(EncoderType), CustomQualityLevel, CInt(H264_Profile), Video_AutoBitrateLimit, Math.Round(Video_AutoFrameRateLimit, 2), OutputFrameRate)
   End Function
 

@@ -22,7 +22,7 @@ Public Class EncoderTests
     <InlineData(2000, 1080, 3)>
     <InlineData(1080, 900, 2)>
     <InlineData(720, 480, 1)>
-    <InlineData(480, 360, 2)>
+    <InlineData(480, 360, 1)>
     <InlineData(720, 720, 0)>
     <InlineData(360, 720, 0)>
     Public Sub QualityRulePicksResolutionByHeightLimit(sourceHeight As Integer, heightLimit As Integer, expected As Integer)
@@ -35,7 +35,13 @@ Public Class EncoderTests
         Dim settings As New VF_SimpleEncodingSettings With {.OutputResolution = VF_SimpleEncodingSettings.EnumOutputResolution.HD,
             .Quality = EnumAutoQualityLevel.Custom, .CustomQualityLevel = 150, .Video_AutoFrameRateLimit = 29.97003}
         Assert.Contains("CustomQualityLevel=100,", settings.ToSerializedString())
-        Assert.Contains("Video_AutoFrameRateLimit=29.97,", settings.ToSerializedString())
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Contains("Video_AutoFrameRateLimit=29.97,", settings.ToSerializedString())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
 
         Dim h264 As VF_H264Profile = settings.GenerateSystemH264Profile()
         Assert.True(h264.Video_ResizeEnabled)

@@ -52,7 +52,7 @@ Public Class QualityEncodingRule
             ' at the limit keeps its own resolution.
             If sourceVideoHeight > VideoHeightLimit Then
                 ' For limits of 480 and up, this picks the largest preset not above the limit, so
-                ' 900 gives HD.
+                ' 900 gives HD. Lower limits get the smallest preset, SD.
                 If VideoHeightLimit >= 1080 Then
                     .OutputResolution = VF_SimpleEncodingSettings.EnumOutputResolution.FullHD
                 ElseIf VideoHeightLimit >= 720 Then
@@ -60,7 +60,7 @@ Public Class QualityEncodingRule
                 ElseIf VideoHeightLimit >= 480 Then
                     .OutputResolution = VF_SimpleEncodingSettings.EnumOutputResolution.SD
                 Else
-                    .OutputResolution = VF_SimpleEncodingSettings.EnumOutputResolution.HD
+                    .OutputResolution = VF_SimpleEncodingSettings.EnumOutputResolution.SD
                 End If
             Else
                 .OutputResolution = VF_SimpleEncodingSettings.EnumOutputResolution.Source
