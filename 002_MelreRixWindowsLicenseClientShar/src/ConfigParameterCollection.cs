@@ -72,7 +72,7 @@ namespace MelreRix.Windows.License.Client.Shared
     /// <summary>
     /// 환경설정 파일 파라미터 컬렉션
     /// </summary>
-    public  class ParameterCollection :  System.Collections.Generic.List<MelreRix.Windows.License.Client.Shared.Parameter>
+    public  class ParameterCollection :  System.Collections.Generic.List<Parameter>
     {
         public ParameterCollection()
         {
@@ -84,7 +84,7 @@ namespace MelreRix.Windows.License.Client.Shared
         /// <remarks>문자열 형식 param1=value1,param2=value2 ...</remarks>
         public string ParameterString {
             get {
-                return this.GetParamegerString();
+                return this.GetParameterString();
             }
             set {
                 this.ParseParam(value);
@@ -95,12 +95,10 @@ namespace MelreRix.Windows.License.Client.Shared
         /// 파라미터 컬렉션을 파라미터 딕셔너리로 변환
         /// </summary>
         /// <remarks>중복키 검사 후 없는 항목만 추가됨</remarks>
-        public MelreRix.Windows.License.Client.Shared.ParameterDictionary ToParameterDictionary()
+        public ParameterDictionary ToParameterDictionary()
         {
-            MelreRix.Windows.License.Client.Shared.ParameterCollection _Param = this;
-
-            MelreRix.Windows.License.Client.Shared.ParameterDictionary _paramDict = new MelreRix.Windows.License.Client.Shared.ParameterDictionary();
-            foreach (MelreRix.Windows.License.Client.Shared.Parameter p in _Param)
+            ParameterDictionary _paramDict = new ParameterDictionary();
+            foreach (Parameter p in this)
             {
                 // When names repeat, the first entry wins and later ones are skipped, which
                 // matches GetValue and SetValue.
@@ -118,8 +116,7 @@ namespace MelreRix.Windows.License.Client.Shared
         /// </summary>
         public bool Contains(string paramName)
         {
-            MelreRix.Windows.License.Client.Shared.ParameterCollection _Param = this;
-            foreach (MelreRix.Windows.License.Client.Shared.Parameter p in _Param) {
+            foreach (Parameter p in this) {
                 // The comparison is binary, so names are case-sensitive, and
                 // Operators.CompareString treats a null name as equal to "".
                 if (Operators.CompareString(p.Name, paramName, false) == 0) {
@@ -135,9 +132,7 @@ namespace MelreRix.Windows.License.Client.Shared
         /// </summary>
         public string GetValue(string paramName, string defaultValue)
         {
-            MelreRix.Windows.License.Client.Shared.ParameterCollection _Param = this;
-
-            foreach (MelreRix.Windows.License.Client.Shared.Parameter p in _Param) {
+            foreach (Parameter p in this) {
                 if (Operators.CompareString(p.Name, paramName, false) == 0) {
                     return p.Value;
                 }
@@ -157,14 +152,14 @@ namespace MelreRix.Windows.License.Client.Shared
             {
                 // First cannot fail because Contains just matched. Only the first of any
                 // duplicates is updated.
-                MelreRix.Windows.License.Client.Shared.Parameter p = (from Parameter p_loopVariable in this
+                Parameter p = (from Parameter p_loopVariable in this
                     where Operators.CompareString(p_loopVariable.Name, paramName, false) == 0
                     select p_loopVariable).First<Parameter>();
                 p.Value = value;
             }
             else
             {
-                MelreRix.Windows.License.Client.Shared.Parameter newParam = new MelreRix.Windows.License.Client.Shared.Parameter(paramName, value);
+                Parameter newParam = new Parameter(paramName, value);
                 this.Add(newParam);
             }
         }
@@ -173,12 +168,11 @@ namespace MelreRix.Windows.License.Client.Shared
         /// 파라미터 명칭과 값을 문자열 형식으로 변환해 반환 param1=value1,param2=value2 ...
         /// </summary>
         /// <remarks>값의 쉼표와 등호는 %2C, %3D로 치환됨</remarks>
-        private string GetParamegerString()
+        private string GetParameterString()
         {
-            MelreRix.Windows.License.Client.Shared.ParameterCollection _Param = this;
             System.Text.StringBuilder SB = new System.Text.StringBuilder();
 
-            foreach (MelreRix.Windows.License.Client.Shared.Parameter p in _Param) {
+            foreach (Parameter p in this) {
                 // Every entry is written with a leading ", " and the first two characters are cut
                 // off below. {a=1, b="x,y"} gives "a=1, b=x%2Cy", and ParseParam trims the space
                 // back out.
@@ -255,8 +249,8 @@ namespace MelreRix.Windows.License.Client.Shared
     /// <summary>
     /// 환경설정 파일 필드 딕셔너리
     /// </summary>
-    /// <remarks>Dictionary(Of String, MelreRix.Windows.License.Client.Shared.Parameter)에서 중복키 제외</remarks>
-    public  class ParameterDictionary :  System.Collections.Generic.Dictionary<string, MelreRix.Windows.License.Client.Shared.Parameter>
+    /// <remarks>Dictionary(Of String, Parameter)에서 중복키 제외</remarks>
+    public  class ParameterDictionary :  System.Collections.Generic.Dictionary<string, Parameter>
     {
         public ParameterDictionary()
         {
@@ -281,7 +275,7 @@ namespace MelreRix.Windows.License.Client.Shared
         /// 지정한 파라미터 이름에 대한 파라미터 개체를 할당합니다. 지정한 파라미터가 존재하는 경우에만 개체에 값이 할당됩니다.
         /// </summary>
         [DescriptionAttribute("지정한 파라미터 이름에 대한 파라미터 개체를 할당합니다. 지정한 파라미터가 존재하는 경우에만 개체에 값이 할당됩니다.")]
-        public bool TryGetParameter(string paramName, ref MelreRix.Windows.License.Client.Shared.Parameter paramObject)
+        public bool TryGetParameter(string paramName, ref Parameter paramObject)
         {
             if (this.ContainsKey(paramName)) {
                 // On a miss the caller's object is left unchanged; only the return value reports
@@ -297,7 +291,7 @@ namespace MelreRix.Windows.License.Client.Shared
         /// 지정한 파라미터 이름에 대한 파라미터개체를 반환합니다. 파라미터가 존재하지 않으면 Null이 반환됩니다.
         /// </summary>
         [DescriptionAttribute("지정한 파라미터 이름에 대한 파라미터개체를 반환합니다. 파라미터가 존재하지 않으면 Null이 반환됩니다.")]
-        public MelreRix.Windows.License.Client.Shared.Parameter GetParameter(string paramName)
+        public Parameter GetParameter(string paramName)
         {
             if (this.ContainsKey(paramName)) {
                 return this[paramName];

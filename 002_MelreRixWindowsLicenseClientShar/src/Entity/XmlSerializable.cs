@@ -1,13 +1,12 @@
 using System;
 using System.Xml.Serialization;
-using Microsoft.VisualBasic.CompilerServices;
 
 namespace MelreRix.Windows.License.Client.Shared.Entity {
     /// <summary>
     /// 서버 쿼리 결과
     /// </summary>
     /// <remarks>각 서버의 질의 페이지의 응답 데이타를 받는 결과 객체로 사용하거나 또는 서버 응답 XML 데이터의 파싱용으로 사용됨</remarks>
-    public class APIQueryResult : XmlSerializableClassBase<MelreRix.Windows.License.Client.Shared.Entity.APIQueryResult>, MelreRix.Windows.License.Client.Shared.Entity.IAPIQueryResult {
+    public class APIQueryResult : XmlSerializableClassBase<APIQueryResult>, IAPIQueryResult {
         private bool _result;
 	    private int _resultCode;
 	    private string _message;
@@ -91,11 +90,11 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
     /// 서버 커맨딩 응답 결과
     /// </summary>
     /// <remarks>서버측 최종 결과 메시지에 대한 파서</remarks>
-    public class ExecuteServerCommandResult : XmlSerializableClassBase<MelreRix.Windows.License.Client.Shared.Entity.ExecuteServerCommandResult>, MelreRix.Windows.License.Client.Shared.Entity.IAPIQueryResult {
+    public class ExecuteServerCommandResult : XmlSerializableClassBase<ExecuteServerCommandResult>, IAPIQueryResult {
         private bool _result;
         private int _resultCode;
         private string _message;
-        private MelreRix.Windows.License.Client.Shared.ParameterCollection _parameters;
+        private ParameterCollection _parameters;
 
         /// <summary>
         /// 결과 값 설정 여부
@@ -148,7 +147,7 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
         /// </summary>
         /// <remarks>ResultMessage parses into this, so XML carries the message alone.</remarks>
         [XmlIgnore]
-        public MelreRix.Windows.License.Client.Shared.ParameterCollection Parameters {
+        public ParameterCollection Parameters {
             get {
                 return _parameters;
             }
@@ -218,7 +217,7 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
     /// <summary>
     /// 라이선스 서버로 전송할 라이선스 정보 요청 정의
     /// </summary>
-    public class LicenseRequestData : XmlSerializableClassBase<MelreRix.Windows.License.Client.Shared.Entity.LicenseRequestData> {
+    public class LicenseRequestData : XmlSerializableClassBase<LicenseRequestData> {
         [XmlAttribute]
         public string PrivateIP;
         [XmlAttribute]
@@ -246,15 +245,15 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
         /// <summary>
         /// 확장 데이터를 파라미터 컬렉션으로 파싱해 반환한다.
         /// </summary>
-        public MelreRix.Windows.License.Client.Shared.ParameterCollection GetExtensionDataParams() {
+        public ParameterCollection GetExtensionDataParams() {
             // Any parse failure, such as a null ExtensionData failing at Split, yields an empty
             // collection instead of an exception.
             try {
-                MelreRix.Windows.License.Client.Shared.ParameterCollection parameters = new MelreRix.Windows.License.Client.Shared.ParameterCollection();
+                ParameterCollection parameters = new ParameterCollection();
                 parameters.ParameterString = this.ExtensionData;
                 return parameters;
             } catch (Exception) {
-                return new MelreRix.Windows.License.Client.Shared.ParameterCollection();
+                return new ParameterCollection();
             }
         }
 
@@ -269,8 +268,7 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
             this.Password = "";
             this.ProductID = "";
             this.ProductVersion = "0.0";
-            // This parses the text to the integer 1042, the default for LocaleID.
-            this.LocaleID = Conversions.ToInteger("1042");
+            this.LocaleID = 1042;
             this.MacHash = "";
             this.Action = "";
             this.ExtensionData = "";
@@ -281,7 +279,7 @@ namespace MelreRix.Windows.License.Client.Shared.Entity {
     /// <summary>
     /// 사용자 라이선스 검증 서버로 데이터 전송시 필요한 비암호화 속성 정의
     /// </summary>
-    public class ServerCommandData : XmlSerializableClassBase<MelreRix.Windows.License.Client.Shared.Entity.ServerCommandData> {
+    public class ServerCommandData : XmlSerializableClassBase<ServerCommandData> {
         /// <summary>
         /// The short attribute names are what appears in the XML, so renaming them changes the
         /// serialized format.
