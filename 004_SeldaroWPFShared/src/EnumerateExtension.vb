@@ -88,7 +88,6 @@ Public NotInheritable Class EnumerateExtension
       If serviceProvider IsNot Nothing Then
          Dim provideValueTarget = TryCast(serviceProvider.GetService(GetType(IProvideValueTarget)), IProvideValueTarget)
          If provideValueTarget IsNot Nothing Then
-            Dim targetObject = provideValueTarget.TargetObject
             Dim targetElement = TryCast(provideValueTarget.TargetObject, DependencyObject)
             Dim language As XmlLanguage = If(targetElement IsNot Nothing, DirectCast(targetElement.GetValue(FrameworkElement.LanguageProperty), XmlLanguage), Nothing)
             If targetElement IsNot Nothing AndAlso language IsNot Nothing Then

@@ -56,10 +56,10 @@ Public Class MultiScreenWindowHelper
          End If
 
          ' The target screen is the one under the mouse, not the owner's screen.
-         Dim windowWorkingArea As Screen = Screen.FromPoint(MouseHelper.MousePosition)
+         Dim targetScreen As Screen = Screen.FromPoint(MouseHelper.MousePosition)
          ' When the mouse is on the owner's screen, nothing is changed and True is still
          ' returned.
-         If Screen.FromPoint(MouseHelper.MousePosition).DeviceName <> Screen.FromWindow(ownerWindow).DeviceName Then
+         If targetScreen.DeviceName <> Screen.FromWindow(ownerWindow).DeviceName Then
 
             ' Kept so the Loaded handler can put the requested location back after manual
             ' centering.
@@ -72,12 +72,11 @@ Public Class MultiScreenWindowHelper
             If targetWindow.WindowStartupLocation = WindowStartupLocation.CenterOwner OrElse targetWindow.WindowStartupLocation = WindowStartupLocation.CenterScreen Then
                'CenterScreen will almost position correctly but actually positions from the mainscreen working area center, which is different from the current screens center, and better is the center of the screens working area.
                targetWindow.WindowStartupLocation = WindowStartupLocation.Manual
-               targetWindow.WindowStartupLocation = WindowStartupLocation.Manual
                'We set the position in advance so we don't see the window flash on the mainscreen at startup.
-               targetWindow.Left = windowWorkingArea.WpfWorkingArea.Left
+               targetWindow.Left = targetScreen.WpfWorkingArea.Left
                ' Pre-position at the target screen's top-left; the Loaded handler does the real
                ' centering.
-               targetWindow.Top = windowWorkingArea.WpfWorkingArea.Top
+               targetWindow.Top = targetScreen.WpfWorkingArea.Top
                Dim loadedInfo = targetWindow.GetType().GetEvent("Loaded")
                ' The location and position changes above remain in effect when False is
                ' returned here.
@@ -95,8 +94,8 @@ Public Class MultiScreenWindowHelper
                         targetWindow.WindowStartupLocation = WindowStartupLocation.Manual
                         ' Centers on the WPF-unit working area. E.g. Left 1920, Width 1920,
                         ' ActualWidth 800 gives 1920 + 560 = 2480.
-                        targetWindow.Left = windowWorkingArea.WpfWorkingArea.Left + (windowWorkingArea.WpfWorkingArea.Width - targetWindow.ActualWidth) / 2
-                        targetWindow.Top = windowWorkingArea.WpfWorkingArea.Top + (windowWorkingArea.WpfWorkingArea.Height - targetWindow.ActualHeight) / 2
+                        targetWindow.Left = targetScreen.WpfWorkingArea.Left + (targetScreen.WpfWorkingArea.Width - targetWindow.ActualWidth) / 2
+                        targetWindow.Top = targetScreen.WpfWorkingArea.Top + (targetScreen.WpfWorkingArea.Height - targetWindow.ActualHeight) / 2
                         ' Queued on the dispatcher, so the original location is restored only
                         ' after this Loaded handling ends.
                         targetWindow.Dispatcher.BeginInvoke(
@@ -108,8 +107,8 @@ Public Class MultiScreenWindowHelper
                   loadedInfo.AddEventHandler(targetWindow, New EventHandler(
                      Sub(sender As Object, e As EventArgs)
                         targetWindow.WindowStartupLocation = WindowStartupLocation.Manual
-                        targetWindow.Left = windowWorkingArea.WpfWorkingArea.Left + (windowWorkingArea.WpfWorkingArea.Width - targetWindow.ActualWidth) / 2
-                        targetWindow.Top = windowWorkingArea.WpfWorkingArea.Top + (windowWorkingArea.WpfWorkingArea.Height - targetWindow.ActualHeight) / 2
+                        targetWindow.Left = targetScreen.WpfWorkingArea.Left + (targetScreen.WpfWorkingArea.Width - targetWindow.ActualWidth) / 2
+                        targetWindow.Top = targetScreen.WpfWorkingArea.Top + (targetScreen.WpfWorkingArea.Height - targetWindow.ActualHeight) / 2
                         targetWindow.Dispatcher.BeginInvoke(
                            Sub()
                               targetWindow.WindowStartupLocation = originalLocation
@@ -121,8 +120,8 @@ Public Class MultiScreenWindowHelper
                ' Other locations treat Left/Top as offsets into the target working area,
                ' clamped so the right edge stays inside. A NaN size counts as 100. E.g. area
                ' 1920 to 3840, Left 100, Width 400 gives Min(2020, 3440) = 2020.
-               targetWindow.Left = Math.Min(windowWorkingArea.WpfWorkingArea.Left + targetWindow.Left, windowWorkingArea.WpfWorkingArea.Right - (If(Not Double.IsNaN(targetWindow.Width), targetWindow.Width, 100)))
-               targetWindow.Top = Math.Min(windowWorkingArea.WpfWorkingArea.Top + targetWindow.Top, windowWorkingArea.WpfWorkingArea.Bottom - (If(Not Double.IsNaN(targetWindow.Height), targetWindow.Height, 100)))
+               targetWindow.Left = Math.Min(targetScreen.WpfWorkingArea.Left + targetWindow.Left, targetScreen.WpfWorkingArea.Right - (If(Not Double.IsNaN(targetWindow.Width), targetWindow.Width, 100)))
+               targetWindow.Top = Math.Min(targetScreen.WpfWorkingArea.Top + targetWindow.Top, targetScreen.WpfWorkingArea.Bottom - (If(Not Double.IsNaN(targetWindow.Height), targetWindow.Height, 100)))
             End If
 
          End If

@@ -25,7 +25,7 @@ Public Class TransformHelper
       End If
 
       ' Add the appropriate transform to this transform group
-      Dim scale As ScaleTransform = DirectCast(group.Children.Where(Function(t As Transform) ( TypeOf t Is ScaleTransform )).Select(function(t) (t)).FirstOrDefault(), ScaleTransform)
+      Dim scale As ScaleTransform = group.Children.OfType(Of ScaleTransform)().FirstOrDefault()
       ' Only the first ScaleTransform is reused. New ones are appended, so their position among
       ' the group's children affects the result.
       If scale Is Nothing Then
@@ -55,7 +55,7 @@ Public Class TransformHelper
       End If
 
       ' Add the appropriate transform to this transform group
-      Dim translation As TranslateTransform = DirectCast(group.Children.Where(Function(t As Transform) ( TypeOf t Is TranslateTransform )).Select(Function(t) (t)).FirstOrDefault(), TranslateTransform)
+      Dim translation As TranslateTransform = group.Children.OfType(Of TranslateTransform)().FirstOrDefault()
       If translation Is Nothing Then
          translation = New TranslateTransform() with {.X = x,
                                                       .Y = y}

@@ -43,7 +43,6 @@ Public Class WPFImageHelper
                     memoryStream.SetLength(tempStream.Length)
                     tempStream.Read(memoryStream.GetBuffer(), 0, CInt(tempStream.Length))
                     memoryStream.Flush()
-                    tempStream.Close()
                 End Using
 
 
@@ -106,15 +105,15 @@ Public Class WPFImageHelper
             ' Clearing Source first means a failed load leaves the control empty instead of
             ' showing the previous image.
             imgCtrl.Source = Nothing
-            Dim bi3 As New BitmapImage()
+            Dim bitmapImage As New BitmapImage()
 
-            bi3.BeginInit()
+            bitmapImage.BeginInit()
             ' RelativeOrAbsolute accepts both relative and absolute URIs; any failure is
             ' swallowed.
-            bi3.UriSource = New Uri(imgURL, UriKind.RelativeOrAbsolute)
-            bi3.EndInit()
+            bitmapImage.UriSource = New Uri(imgURL, UriKind.RelativeOrAbsolute)
+            bitmapImage.EndInit()
 
-            imgCtrl.Source = bi3
+            imgCtrl.Source = bitmapImage
 
         Catch ex As Exception
 

@@ -75,14 +75,14 @@ Namespace ValueConverters
         ''' an Object target accepts a String. When it is False, the requested type must be the
         ''' supported type or derive from it, as every specific enum type derives from Enum.
         ''' </summary>
-        Private Shared Sub CheckTargetType(supportedTargeType As Type, requestedTargetType As Type, covariance As Boolean)
+        Private Shared Sub CheckTargetType(supportedTargetType As Type, requestedTargetType As Type, covariance As Boolean)
             If covariance Then
-                If requestedTargetType.IsAssignableFrom(supportedTargeType) = False Then
-                    Throw New ArgumentException(String.Format(CultureInfo.CurrentCulture, My.Resources.Resources.TargetNotExtendingType, requestedTargetType.Name, supportedTargeType.Name), "targetType")
+                If requestedTargetType.IsAssignableFrom(supportedTargetType) = False Then
+                    Throw New ArgumentException(String.Format(CultureInfo.CurrentCulture, My.Resources.Resources.TargetNotExtendingType, requestedTargetType.Name, supportedTargetType.Name), "targetType")
                 End If
             Else
-                If supportedTargeType.IsAssignableFrom(requestedTargetType) = False Then
-                    Throw New ArgumentException(String.Format(CultureInfo.CurrentCulture, My.Resources.Resources.TargetNotExtendingType, requestedTargetType.Name, supportedTargeType.Name), "targetType")
+                If supportedTargetType.IsAssignableFrom(requestedTargetType) = False Then
+                    Throw New ArgumentException(String.Format(CultureInfo.CurrentCulture, My.Resources.Resources.TargetNotExtendingType, requestedTargetType.Name, supportedTargetType.Name), "targetType")
                 End If
             End If
         End Sub
