@@ -41,7 +41,7 @@ Namespace Data
         ''' </summary>
         Public Shadows Function Contains(deviceName As String) As Boolean
             Dim result = (From x In Me Where String.Equals(x.DeviceName, deviceName, StringComparison.InvariantCultureIgnoreCase) Select x).FirstOrDefault()
-            Return If(result Is Nothing, False, True)
+            Return result IsNot Nothing
         End Function
 
         Public Function Find(deviceName As String) As CommonCameraEffectSettings

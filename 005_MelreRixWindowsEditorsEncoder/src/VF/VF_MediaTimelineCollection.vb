@@ -233,17 +233,17 @@ Namespace VF
             ' An empty path is rejected before File.Exists and FileInfo run, because FileInfo
             ' throws on an empty string.
             If String.IsNullOrEmpty(SourceVideoFile) Then
-                Return New VF_BooleanResult(False, "Source Video file was not assigned.", -1)
+                Return New VF_BooleanResult(False, "Source Video file was not assigned.", EnumVFResultCode.InputMediaFileNotAssigned)
             End If
 
             If Not File.Exists(SourceVideoFile) Then
-                Return New VF_BooleanResult(False, "Source video file does not exist.", -2)
+                Return New VF_BooleanResult(False, "Source video file does not exist.", EnumVFResultCode.InputMediaFileNotExists)
             End If
 
             Dim fi As FileInfo = New FileInfo(SourceVideoFile)
             ' 200 * 1024 = 204800 bytes, so a file of 204799 bytes fails with code -3.
             If (fi.Length < (200 * 1024)) Then
-                Return New VF_BooleanResult(False, "Source video file size is too small.", -3)
+                Return New VF_BooleanResult(False, "Source video file size is too small.", EnumVFResultCode.InputMediaFileTooSmall)
             End If
 
             Return New VF_BooleanResult(True)

@@ -59,9 +59,9 @@ Namespace VF
         ''' </summary>
         Public Function GetAutoFpsLimit() As Double
             If (TypeOf (Me) Is IVF_AutoQualitySupportVideoProfile) Then
-                Dim tmp = DirectCast(Me, IVF_AutoQualitySupportVideoProfile)
-                If (tmp.Video_AutoFrameRateLimit > 0) Then
-                    Return tmp.Video_AutoFrameRateLimit
+                Dim autoQualityProfile = DirectCast(Me, IVF_AutoQualitySupportVideoProfile)
+                If (autoQualityProfile.Video_AutoFrameRateLimit > 0) Then
+                    Return autoQualityProfile.Video_AutoFrameRateLimit
                 End If
             End If
             Return -1

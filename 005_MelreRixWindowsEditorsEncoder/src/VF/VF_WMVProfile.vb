@@ -57,9 +57,8 @@ Namespace VF
 				Return _customAutoQualityLevel
 			End Get
 			Set(value As Integer)
-				_customAutoQualityLevel = value
-				' Clamps to 0 to 100 after storing, so 150 reads back as 100 and -5 as 0.
-				_customAutoQualityLevel = Math.Min(100, Math.Max(0, _customAutoQualityLevel))
+				' Clamped to 0 to 100, so 150 reads back as 100 and -5 as 0.
+				_customAutoQualityLevel = Math.Min(100, Math.Max(0, value))
 			End Set
 		End Property
 
