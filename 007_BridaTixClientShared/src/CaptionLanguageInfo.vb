@@ -46,12 +46,12 @@ Public Class CaptionLanguageInfo
     ''' </summary>
     Public Sub New(langString As String)
         If Not String.IsNullOrWhiteSpace(langString) Then
-            Dim dummy = langString.Trim.Split("_")
-            Me.Name = dummy.First.Trim
+            Dim parts = langString.Trim.Split("_")
+            Me.Name = parts.First.Trim
             Me.IsTemporary = False
             ' Only exactly two parts mark a temporary language, so "zh_Hant_tmp" keeps Name "zh"
             ' and is not temporary.
-            If dummy.Length = 2 AndAlso dummy(1).Trim.ToLower = "tmp" Then
+            If parts.Length = 2 AndAlso parts(1).Trim.ToLower = "tmp" Then
                 Me.IsTemporary = True
             End If
 

@@ -7,6 +7,6 @@ Public Class CaptionLanguageInfoCollection
     Public Overloads Function Contains(langString As String) As Boolean
         If String.IsNullOrWhiteSpace(langString) Then Return False
 
-        Return Me.Where(Function(x) x.LangString = langString).Select(Function(x) x).Any
+        Return Me.Where(Function(x) x.LangString = langString).Any
     End Function
 End Class

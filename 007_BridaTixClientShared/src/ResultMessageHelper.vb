@@ -33,7 +33,6 @@ Public Class ResultMessageHelper
 
     Public Shared Function CreateLocalizedGenericQueryResult(Of T)(result As Boolean, message As String, resultCode As Integer, cultureName As String) As GenericQueryResult(Of T)
         Dim ret = New GenericQueryResult(Of T)(result, message, resultCode)
-        ret.Result = result
         ret.Message = GetLocalizedResultText(ret.ResultCode, ret.Message, True, False, CreateCutureInfo(cultureName, "en"))
         Return ret
     End Function
