@@ -176,7 +176,7 @@ Public Class SelectAudioInputDeviceDialog
     End Sub
 
     Private Sub SelectAudioInputDeviceDialog_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
-        DisposeAudioCaptureControl()
+        StopAudioCaptureControl()
     End Sub
 
     Private Function InitializeUI() As Boolean
@@ -268,7 +268,7 @@ Public Class SelectAudioInputDeviceDialog
             Return True
         Else
             MessageBox.Show(StringLocalizationResource.Msg_NoAvailableDevices, StringLocalizationResource.TEXT_Notice)
-            DisposeAudioCaptureControl()
+            StopAudioCaptureControl()
             _audioInputDevice = Nothing
 
             Dispatcher.BeginInvoke(New Action(
@@ -376,7 +376,7 @@ Public Class SelectAudioInputDeviceDialog
                 End If
             End With
 
-            DisposeAudioCaptureControl()
+            StopAudioCaptureControl()
 
             ' Saved only after validation passed, as a value named by ParentAppID under the
             ' current user's key, so each calling application keeps its own choice. Cancel saves
@@ -388,7 +388,7 @@ Public Class SelectAudioInputDeviceDialog
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As RoutedEventArgs) Handles btnCancel.Click
-        DisposeAudioCaptureControl()
+        StopAudioCaptureControl()
 
         _audioInputDevice = Nothing
         DialogResult = False
@@ -396,7 +396,7 @@ Public Class SelectAudioInputDeviceDialog
 
 #End Region
 
-    Private Sub DisposeAudioCaptureControl()
+    Private Sub StopAudioCaptureControl()
         If localAudioCapture IsNot Nothing AndAlso localAudioCapture.Status = VFVideoCaptureStatus.Playing Then
             localAudioCapture.Stop()
         End If

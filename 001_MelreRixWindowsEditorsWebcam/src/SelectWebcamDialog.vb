@@ -47,7 +47,7 @@ Partial Public Class SelectWebcamDialog
     Public Sub New(excludeVideoDevices As List(Of String))
         ' This must run first. The lines below touch named controls and visual states that exist
         ' only after InitializeComponent.
-        Me.new()
+        Me.New()
         _excludeVideoDevices = excludeVideoDevices
         tabitemLocal.IsSelected = True
         ' The setter also sets the audio-recording checkbox and switches the audio visual state.
@@ -55,21 +55,21 @@ Partial Public Class SelectWebcamDialog
     End Sub
 
     Public Sub New(excludeVideoDevices As List(Of String), audioInputAllowed As Boolean)
-        Me.new()
+        Me.New()
         _excludeVideoDevices = excludeVideoDevices
         tabitemLocal.IsSelected = True
         Me.AudioInputAllowed = audioInputAllowed
     End Sub
 
     Public Sub New(excludeVideoDevices As List(Of String), excludeAudioDevices As List(Of String), audioInputAllowed As Boolean)
-        Me.new()
+        Me.New()
         _excludeVideoDevices = excludeVideoDevices
         _excludeAudioDevices = excludeAudioDevices
         tabitemLocal.IsSelected = True
         Me.AudioInputAllowed = audioInputAllowed
     End Sub
     Public Sub New(excludeVideoDevices As List(Of String), excludeAudioDevices As List(Of String), audioInputAllowed As Boolean, localCameraOnlyAllowed As Boolean)
-        Me.new()
+        Me.New()
         _excludeVideoDevices = excludeVideoDevices
         _excludeAudioDevices = excludeAudioDevices
         tabitemLocal.IsSelected = True
@@ -294,7 +294,7 @@ Partial Public Class SelectWebcamDialog
         ' selection as Nothing and reports False.
         If Me.cboVideoInputDevice.Items.Count <= 0 Then
             MessageBox.Show(StringLocalizationResource.Msg_NoAvailableDevices, StringLocalizationResource.TEXT_Notice)
-            DisposeVideoCaptureControl()
+            StopVideoCaptureControls()
             _localCameraDevice = Nothing
 
             ' BeginInvoke queues the Idle state. It applies after the current tick handler,
@@ -349,9 +349,9 @@ Partial Public Class SelectWebcamDialog
         Me.cboAudioInputDevice.ItemsSource = _audioDevices
         If _audioDevices.Count > 0 Then
             If _lastLocalCameraInfo IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(_lastLocalCameraInfo.AudioDeviceName) Then
-                Dim lastLocalCamera = (From itm As AudioDevice In Me.cboAudioInputDevice.Items Where itm.DeviceName.ToLower = _lastLocalCameraInfo.AudioDeviceName.ToLower).FirstOrDefault()
-                If lastLocalCamera IsNot Nothing Then
-                    Me.cboAudioInputDevice.SelectedItem = lastLocalCamera
+                Dim lastAudioDevice = (From itm As AudioDevice In Me.cboAudioInputDevice.Items Where itm.DeviceName.ToLower = _lastLocalCameraInfo.AudioDeviceName.ToLower).FirstOrDefault()
+                If lastAudioDevice IsNot Nothing Then
+                    Me.cboAudioInputDevice.SelectedItem = lastAudioDevice
                 Else
                     ' Each assignment here fires cboAudioInputDevice_SelectionChanged and
                     ' reconfigures the capture control. Index 0 stays selected only when every
@@ -626,7 +626,7 @@ Partial Public Class SelectWebcamDialog
 
             ' Previews are stopped before the dialog closes so the capture devices are no longer
             ' in use.
-            DisposeVideoCaptureControl()
+            StopVideoCaptureControls()
 
             ' Only local choices are remembered. Network settings persist only through preset
             ' files.
@@ -640,7 +640,7 @@ Partial Public Class SelectWebcamDialog
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As RoutedEventArgs) Handles btnCancel.Click
-        DisposeVideoCaptureControl()
+        StopVideoCaptureControls()
         _localCameraDevice = Nothing
         Me.DialogResult = False
     End Sub
@@ -649,7 +649,7 @@ Partial Public Class SelectWebcamDialog
     ''' This stops whichever capture control is currently playing. Both controls stay attached to
     ''' their preview panels.
     ''' </summary>
-    Private Sub DisposeVideoCaptureControl()
+    Private Sub StopVideoCaptureControls()
         If localVideoCapture IsNot Nothing AndAlso localVideoCapture.Status = VFVideoCaptureStatus.Playing Then
             localVideoCapture.Stop()
         End If
@@ -1318,7 +1318,7 @@ Partial Public Class SelectWebcamDialog
 
 #Region "Unloading"
     Private Sub SelectWebcamDialog_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
-        DisposeVideoCaptureControl()
+        StopVideoCaptureControls()
     End Sub
 #End Region
 

@@ -56,7 +56,7 @@ Public Class SmartPhoneIPCamAppWizardDialog
         ' The list is rebuilt each time the intro page is committed. With no iOS apps, iOS is
         ' disabled and Android is forced, so the next step never shows an empty list.
         _appList = _helper.GenerateSupportedIPCamAppList()
-        Dim iOSAppCount = _appList.Where(Function(a) a.OSType = SmartPhoneIPCamAppInfo.EnumOSType.iOS).Select(Function(a) a).Count()
+        Dim iOSAppCount = _appList.Where(Function(a) a.OSType = SmartPhoneIPCamAppInfo.EnumOSType.iOS).Count()
         If iOSAppCount = 0 Then
             rbiOS.IsEnabled = False
             rbAndroid.IsChecked = True
@@ -65,9 +65,9 @@ Public Class SmartPhoneIPCamAppWizardDialog
 
     Private Sub wizPageOSType_Commit(sender As Object, e As AvalonWizard.WizardPageConfirmEventArgs) Handles wizPageOSType.Commit
         If rbAndroid.IsChecked = True Then
-            lstApps.ItemsSource = _appList.Where(Function(app) app.OSType = SmartPhoneIPCamAppInfo.EnumOSType.Android).Select(Function(app) app)
+            lstApps.ItemsSource = _appList.Where(Function(app) app.OSType = SmartPhoneIPCamAppInfo.EnumOSType.Android)
         ElseIf rbiOS.IsChecked = True Then
-            lstApps.ItemsSource = _appList.Where(Function(app) app.OSType = SmartPhoneIPCamAppInfo.EnumOSType.iOS).Select(Function(app) app)
+            lstApps.ItemsSource = _appList.Where(Function(app) app.OSType = SmartPhoneIPCamAppInfo.EnumOSType.iOS)
         End If
 
         ' Preselecting the first app shows its QR code at once and lets the select-app page
@@ -130,13 +130,13 @@ Public Class SmartPhoneIPCamAppWizardDialog
         End If
     End Function
 
-    Private Function CreateQRCodeImage(ByRef outputStream As Stream, code As String, margin As Integer, modulerSize As Integer) As Boolean
+    Private Function CreateQRCodeImage(ByRef outputStream As Stream, code As String, margin As Integer, moduleSize As Integer) As Boolean
         Dim config = New J4L.QRCode.QRCode() With {
             .QRCodeMargin = margin,
             .AutoConfigurate = True,
             .Size = Nothing,
             .Code = code,
-            .ModuleSize = modulerSize
+            .ModuleSize = moduleSize
         }
 
         Return config.save(outputStream, Drawing.Imaging.ImageFormat.Jpeg, True)

@@ -10,8 +10,7 @@ Module VFExtensions_Shared
 	<Runtime.CompilerServices.Extension>
 	Friend Function IsDecklinkDevice(ByRef VideoCaptureControl As VideoCapture, deviceName As String) As Boolean
 		Dim enumResult = From d As DecklinkDeviceInfo In VideoCaptureControl.Decklink_CaptureDevices Where d.Name.ToLower() = deviceName.ToLower()
-		Dim result As Boolean = enumResult.Select(Function(d) d).FirstOrDefault() IsNot Nothing
-		Return result
+		Return enumResult.FirstOrDefault() IsNot Nothing
 	End Function
 
 	<Runtime.CompilerServices.Extension>
@@ -61,8 +60,7 @@ Module VFExtensions_Shared
 		If String.IsNullOrWhiteSpace(captureControl.Video_CaptureDevice) Then Return Nothing
 		Dim selectedDeviceName As String = captureControl.Video_CaptureDevice
 		Dim enumResult = From d As VideoCaptureDeviceInfo In captureControl.Video_CaptureDevicesInfo Where d.Name = selectedDeviceName
-		Dim currentDevice = enumResult.Select(Function(d) d).FirstOrDefault()
-		Return currentDevice
+		Return enumResult.FirstOrDefault()
 	End Function
 
 	<Runtime.CompilerServices.Extension>
@@ -71,8 +69,7 @@ Module VFExtensions_Shared
 		If String.IsNullOrWhiteSpace(captureControl.Audio_CaptureDevice) Then Return Nothing
 		Dim selectedDeviceName As String = captureControl.Audio_CaptureDevice
 		Dim enumResult = From d As AudioCaptureDeviceInfo In captureControl.Audio_CaptureDevicesInfo Where d.Name = selectedDeviceName
-		Dim currentDevice = enumResult.Select(Function(d) d).FirstOrDefault()
-		Return currentDevice
+		Return enumResult.FirstOrDefault()
 	End Function
 
 	''' <summary>
@@ -83,7 +80,6 @@ Module VFExtensions_Shared
 	Friend Function GetCurrentAudioFormats(ByRef captureControl As VideoCapture) As List(Of String)
 		If captureControl Is Nothing Then Return New List(Of String)()
 		If String.IsNullOrWhiteSpace(captureControl.Audio_CaptureDevice) Then Return New List(Of String)()
-		Dim selectedDeviceName As String = captureControl.Audio_CaptureDevice
 		Dim currentDevice = GetCurrentAudioCaptureDeviceInfo(captureControl)
 		If currentDevice Is Nothing Then Return New List(Of String)()
 		Return currentDevice.Formats
@@ -95,14 +91,12 @@ Module VFExtensions_Shared
 	''' </summary>
 	Friend Function Contains(devices As List(Of AudioCaptureDeviceInfo), deviceName As String) As Boolean
 		Dim enumResult = From device As AudioCaptureDeviceInfo In devices Where device.Name.Contains(deviceName)
-		Dim result As Boolean = enumResult.Select(Function(device) device).FirstOrDefault() IsNot Nothing
-		Return result
+		Return enumResult.FirstOrDefault() IsNot Nothing
 	End Function
 
 	Friend Function Contains(devices As List(Of VideoCaptureDeviceInfo), deviceName As String) As Boolean
 		Dim enumResult = From device As VideoCaptureDeviceInfo In devices Where device.Name.Contains(deviceName)
-		Dim result As Boolean = enumResult.Select(Function(device) device).FirstOrDefault() IsNot Nothing
-		Return result
+		Return enumResult.FirstOrDefault() IsNot Nothing
 	End Function
 
 	''' <summary>

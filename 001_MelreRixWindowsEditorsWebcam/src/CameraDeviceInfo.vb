@@ -43,7 +43,7 @@ Public Class AudioInputDeviceInfo
     ''' Starts as whitespace so that AdditionalAudioDisplayName treats it as unset and falls back to
     ''' the device name.
     ''' </summary>
-    Private _addtionalAudioDisplayName As String = "  "
+    Private _additionalAudioDisplayName As String = "  "
 
 
     ' Note: This property is set by the user
@@ -95,12 +95,12 @@ Public Class AudioInputDeviceInfo
         ' now parse it:
         If Not String.IsNullOrWhiteSpace(_audioInputFormat) Then
             ' split by comma
-            Dim splitArays As String() = AudioInputFormat.Split(","c)
-            If splitArays IsNot Nothing AndAlso splitArays.Length <> 0 Then
+            Dim formatFields As String() = AudioInputFormat.Split(","c)
+            If formatFields IsNot Nothing AndAlso formatFields.Length <> 0 Then
 
                 ''''''''''''''''''''''''''''''''''
                 ''''''  -  Parse Channel Count
-                Dim fieldFound As String = (From x In splitArays Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("channel") Select x).FirstOrDefault()
+                Dim fieldFound As String = (From x In formatFields Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("channel") Select x).FirstOrDefault()
                 If Not String.IsNullOrWhiteSpace(fieldFound) Then
                     ' "channels" is stripped before "channel", so the plural leaves no stray "s".
                     ' "2 channels" gives 2.
@@ -109,7 +109,7 @@ Public Class AudioInputDeviceInfo
 
                 ''''''''''''''''''''''''''''''''''
                 ''''''  -  Parse Sample Bits
-                Dim sampleBitsField As String = (From x In splitArays Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("bit") Select x).FirstOrDefault()
+                Dim sampleBitsField As String = (From x In formatFields Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("bit") Select x).FirstOrDefault()
                 If Not String.IsNullOrWhiteSpace(sampleBitsField) Then
                     ' "bits" is stripped before "bit" for the same reason. "16 bits" gives 16.
                     Int32.TryParse(sampleBitsField.ToLower().Replace("bits", "").Replace("bit", "").Trim(), _sampleBits)
@@ -117,7 +117,7 @@ Public Class AudioInputDeviceInfo
 
                 ''''''''''''''''''''''''''''''''''
                 ''''''  -  Parse Sample Rate
-                Dim sampleRateField As String = (From x In splitArays Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("hz") Select x).FirstOrDefault()
+                Dim sampleRateField As String = (From x In formatFields Where Not String.IsNullOrWhiteSpace(x) AndAlso x.ToLower().Contains("hz") Select x).FirstOrDefault()
                 If Not String.IsNullOrWhiteSpace(sampleRateField) Then
                     ' "khz" is stripped before "hz", so no "k" is left in front of the number.
                     Dim sampleRateValue As Decimal
@@ -132,8 +132,8 @@ Public Class AudioInputDeviceInfo
                 ''''''''''''''''''''''''''''''''''
                 ''''''  -  Parse Audio Data Type - Don't have more options than what DirectShow gives (ie. PCM)
                 ' The data type is the field that is none of the above, wherever it stands.
-                Dim dataTypeField As String = (From x In splitArays Where Not x.ToLower().Contains("channel") AndAlso Not x.ToLower().Contains("bit") AndAlso Not x.ToLower().Contains("hz") Select x).FirstOrDefault()
-                _audioDataType = If(dataTypeField, splitArays.First()).Trim()
+                Dim dataTypeField As String = (From x In formatFields Where Not x.ToLower().Contains("channel") AndAlso Not x.ToLower().Contains("bit") AndAlso Not x.ToLower().Contains("hz") Select x).FirstOrDefault()
+                _audioDataType = If(dataTypeField, formatFields.First()).Trim()
             End If
 
         End If
@@ -174,8 +174,8 @@ Public Class AudioInputDeviceInfo
 
     Public Property AdditionalAudioDisplayName As String
         Get
-            If Not String.IsNullOrWhiteSpace(_addtionalAudioDisplayName) Then
-                Return _addtionalAudioDisplayName
+            If Not String.IsNullOrWhiteSpace(_additionalAudioDisplayName) Then
+                Return _additionalAudioDisplayName
             Else
                 If IsSystemAudioDeviceName(AdditionalAudioDeviceName) Then
                     Return StringLocalizationResource.TEXT_SystemAudio  '' "System Audio"
@@ -185,7 +185,7 @@ Public Class AudioInputDeviceInfo
         End Get
         Set(value As String)
             ' sets user input: 
-            Me._addtionalAudioDisplayName = value
+            Me._additionalAudioDisplayName = value
         End Set
     End Property
 
