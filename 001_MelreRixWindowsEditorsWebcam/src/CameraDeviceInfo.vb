@@ -91,7 +91,7 @@ Public Class AudioInputDeviceInfo
     End Property
     Private _sampleBits As Integer = 16
 
-    Private Sub [ParseAudioInputFormat]()
+    Private Sub ParseAudioInputFormat()
         ' now parse it:
         If Not String.IsNullOrWhiteSpace(_audioInputFormat) Then
             ' split by comma
@@ -139,7 +139,7 @@ Public Class AudioInputDeviceInfo
         End If
     End Sub
 
-    Public Function [ToString]() As String
+    Public Function ToString() As String
         ' The same masking as GetSafeLogData: any name containing "visioforge" is written as
         ' SystemAudio.
         Return String.Format("AudioDeviceName={0}, AudioInputFormat={1}, AdditionalAudioDeviceName={2}", _
@@ -235,7 +235,7 @@ Public Class AudioInputDeviceInfo
     ''' Used for logging, so no sensitive data is exposed
     ''' </summary>
     ''' <returns></returns>
-    Public Function [GetSafeLogData]() As String
+    Public Function GetSafeLogData() As String
         ' ****Note**** - Any sensitive data must be changed for safe log so no sensitive data is shown
         Return String.Format("AudioDeviceName={0}, AudioInputFormat={1}, AdditionalAudioDeviceName={2}", _
                              If(AudioDeviceName.ToLower().Contains("visioforge"), "SystemAudio", AudioDeviceName), _
@@ -268,7 +268,7 @@ Public MustInherit Class CameraDeviceInfo
     ''' <summary>
     ''' Log text in which system-audio device names are replaced by SystemAudio.
     ''' </summary>
-    Public MustOverride Function [GetSafeLogData]() As String
+    Public MustOverride Function GetSafeLogData() As String
 
     Public Property AudioInputEnabled As Boolean = False
 
@@ -302,7 +302,7 @@ Public Class LocalCameraDeviceInfo
     Public Property UseBestAudioInputFormat As Boolean = False
     Public Property AdditionalAudioDeviceName As String = ""
 
-    Public Function [ToString]() As String
+    Public Function ToString() As String
         Return String.Format("DeviceName={0}, InputFormat={1}, FrameRate={2}, AudioDeviceName={3}, AudioInputFormat={4}, AdditionalAudioDeviceName={5}", _
                              Me.DeviceName, Me.InputFormat, Me.FrameRate.ToString(), If(AudioDeviceName.ToLower().Contains("visioforge"), "SystemAudio", AudioDeviceName), _
                              Me.AudioInputFormat, If(AdditionalAudioDeviceName.ToLower().Contains("visioforge"), "SystemAudio", AdditionalAudioDeviceName))
@@ -350,7 +350,7 @@ Public Class LocalCameraDeviceInfo
     ''' Never returns an empty size. A missing or unparseable format falls back to 1280x720, and
     ''' screen capture without a format uses the primary screen's bounds.
     ''' </summary>
-    Public ReadOnly Property [VideoCaptureSize] As System.Windows.Size
+    Public ReadOnly Property VideoCaptureSize As System.Windows.Size
         Get
             If InputFormat Is Nothing OrElse InputFormat = "" Then
                 If IsScreenCaptureDevice Then
@@ -443,7 +443,7 @@ Public Class LocalCameraDeviceInfo
     ''' Used for logging, so no sensitive data is exposed
     ''' </summary>
     ''' <returns></returns>
-    Public Overrides Function [GetSafeLogData]() As String
+    Public Overrides Function GetSafeLogData() As String
         ' ****Note**** - Any sensitive data must be changed for safe log so no sensitive data is shown
         Return String.Format("DeviceName={0}, InputFormat={1}, FrameRate={2}, AudioDeviceName={3}, AudioInputFormat={4}, AdditionalAudioDeviceName={5}", _
                              Me.DeviceName, _

@@ -12,15 +12,15 @@ Public Class NegativeValueConverter
     ''' for this file. Types not listed, such as Short, Byte or Nothing, are returned unchanged.
     ''' </summary>
     Public Function Convert(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
-        If TypeOf value Is [Double] Then
+        If TypeOf value Is Double Then
             Return -value
         ElseIf TypeOf value Is Integer Then
             Return -value
         ElseIf TypeOf value Is Long Then
             Return -value
-        ElseIf TypeOf value Is [Single] Then
+        ElseIf TypeOf value Is Single Then
             Return -value
-        ElseIf TypeOf value Is [Decimal] Then
+        ElseIf TypeOf value Is Decimal Then
             Return -value
         ElseIf TypeOf value Is Boolean Then
             Return Not value
@@ -37,15 +37,15 @@ Public Class NegativeValueConverter
     End Function
 
     Public Function ConvertBack(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.ConvertBack
-        If TypeOf value Is [Double] Then
+        If TypeOf value Is Double Then
             Return -value
         ElseIf TypeOf value Is Integer Then
             Return -value
         ElseIf TypeOf value Is Long Then
             Return -value
-        ElseIf TypeOf value Is [Single] Then
+        ElseIf TypeOf value Is Single Then
             Return -value
-        ElseIf TypeOf value Is [Decimal] Then
+        ElseIf TypeOf value Is Decimal Then
             Return -value
         ElseIf TypeOf value Is Boolean Then
             Return Not value

@@ -73,7 +73,7 @@ Friend Class RegistryHelper
 		ElseIf GetType(T) Is GetType(Long) Then
 			key.SetValue(name, value, RegistryValueKind.QWord)
 		ElseIf GetType(T) Is GetType(String) Then
-			key.SetValue(name, value, RegistryValueKind.[String])
+			key.SetValue(name, value, RegistryValueKind.String)
 		Else
 			key.SetValue(name, value)
 		End If

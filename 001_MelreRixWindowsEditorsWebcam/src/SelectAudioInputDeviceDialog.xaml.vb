@@ -165,7 +165,7 @@ Public Class SelectAudioInputDeviceDialog
         Sub()
             ' The timer is stopped first so initialization runs once; otherwise Tick would repeat
             ' every 100 ms.
-            timer.[Stop]()
+            timer.Stop()
             If Not InitializeUI() Then
                 Me.DialogResult = False
                 Me.Close()
@@ -422,7 +422,7 @@ Public Class SelectAudioInputDeviceDialog
     End Sub
 
     Private Sub btnStopPreview_Click(sender As Object, e As RoutedEventArgs) Handles btnStopPreview.Click
-        localAudioCapture.[Stop]()
+        localAudioCapture.Stop()
         _isAudioPreviewStarted = False
         VisualStateManager.GoToElementState(LayoutRoot, "AudioPreviewStopped", True)
     End Sub

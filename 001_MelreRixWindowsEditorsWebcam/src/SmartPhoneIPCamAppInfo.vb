@@ -1,12 +1,12 @@
 Public Class SmartPhoneIPCamAppInfo
-	Public Property [OSType] As EnumOSType = EnumOSType.Android
-	Public Property [AppName] As String = ""
-	Public Property [DeveloperName] As String = ""
-	Public Property [AppStoreUrl] As String = ""
-	Public Property [EngineType] As Integer = 6
-	Public Property [IsAudioSupported] As Boolean = False
-	Public Property [StreamingAddressBase] As String = ""
-	Public Property [StreamingAddressSuffix] As String = ""
+	Public Property OSType As EnumOSType = EnumOSType.Android
+	Public Property AppName As String = ""
+	Public Property DeveloperName As String = ""
+	Public Property AppStoreUrl As String = ""
+	Public Property EngineType As Integer = 6
+	Public Property IsAudioSupported As Boolean = False
+	Public Property StreamingAddressBase As String = ""
+	Public Property StreamingAddressSuffix As String = ""
 
 	Friend ReadOnly Property FullStreamingUrl As String
 		Get

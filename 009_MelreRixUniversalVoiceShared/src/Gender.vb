@@ -3,6 +3,6 @@
 ''' </summary>
 Public Enum Gender As Integer
     Unknown
-    [Male]
-    [Female]
+    Male
+    Female
 End Enum

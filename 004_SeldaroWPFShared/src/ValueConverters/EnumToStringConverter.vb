@@ -21,7 +21,7 @@ Namespace ValueConverters
             ' check that we have a string as target
             CheckTargetType(GetType(String), targetType, True)
             ' get field info object for selected enum
-            Dim enumField As FieldInfo = value.[GetType]().GetField(value.ToString(), BindingFlags.[Static] Or BindingFlags.[Public])
+            Dim enumField As FieldInfo = value.GetType().GetField(value.ToString(), BindingFlags.Static Or BindingFlags.Public)
 
             ' A combined flags value or an undefined number has no single member name, so no field
             ' matches.
