@@ -7,8 +7,6 @@ Imports System.Drawing
 ''' use" label.
 ''' </summary>
 Public Class AudioDevice
-    Private _deviceTitle As String = ""
-
     Public Property IsSystemAudio As Boolean = False
 
     Public Property DeviceName As String = ""

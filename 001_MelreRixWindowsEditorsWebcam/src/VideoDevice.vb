@@ -1,7 +1,5 @@
 Public Class VideoDevice
 
-    Private _deviceTitle As String = ""
-
     Public Sub New()
     End Sub
 

@@ -212,9 +212,7 @@ namespace MelreRix.Windows.License.Client.Shared
                     Value = s
                 });
             } else {
-                string[] _array = L;
-                for (int i = 0; i < _array.Length; i ++) {
-                    var l = _array[i];
+                foreach (string l in L) {
                     string[] c = l.Split('=');
                     // Only pieces with exactly one '=' are kept. "a" and "a=b=c" are dropped
                     // without error, and so are empty pieces such as the one after a trailing
