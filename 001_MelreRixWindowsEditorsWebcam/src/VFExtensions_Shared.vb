@@ -78,8 +78,6 @@ Module VFExtensions_Shared
 	''' </summary>
 	<Runtime.CompilerServices.Extension>
 	Friend Function GetCurrentAudioFormats(ByRef captureControl As VideoCapture) As List(Of String)
-		If captureControl Is Nothing Then Return New List(Of String)()
-		If String.IsNullOrWhiteSpace(captureControl.Audio_CaptureDevice) Then Return New List(Of String)()
 		Dim currentDevice = GetCurrentAudioCaptureDeviceInfo(captureControl)
 		If currentDevice Is Nothing Then Return New List(Of String)()
 		Return currentDevice.Formats
